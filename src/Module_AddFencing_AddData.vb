@@ -11,7 +11,7 @@ Public Module Module_AddFencing_AddData
 
     <CommandMethod("AddFencing_AddData")>
     Public Sub AddFencing_AddData()
-        Dim acDoc As Document = Application.DocumentManager.MdiActiveDocument
+        Dim acDoc As Document = Core.Application.DocumentManager.MdiActiveDocument
         Dim acCurDb As Database = acDoc.Database
         Dim acEd As Editor = acDoc.Editor
 

@@ -13,7 +13,7 @@ Public Module Module_AddFencing_OffsetLines
     <CommandMethod("AddFencing_OffsetLines")>
     Public Sub AddFencing_OffsetLines()
 
-        Dim acDoc As Document = Application.DocumentManager.MdiActiveDocument
+        Dim acDoc As Document = Core.Application.DocumentManager.MdiActiveDocument
         Dim acCurDb As Database = acDoc.Database
         Dim acEd As Editor = acDoc.Editor
 
@@ -172,7 +172,7 @@ Public Module Module_AddFencing_OffsetLines
             filteredPolylinesInfo.Sort(Function(x, y) x.Item2.CompareTo(y.Item2))
 
             ' Set the point display style
-            Dim acActiveDocument As Document = Application.DocumentManager.MdiActiveDocument
+            Dim acActiveDocument As Document = Core.Application.DocumentManager.MdiActiveDocument
             ' PDMODE and PDSIZE apply to the whole drawing, so existing points change appearance
             ' too. A positive PDSIZE is an absolute size in drawing units.
             acActiveDocument.Database.Pdmode = 34

@@ -77,9 +77,9 @@ Public Module Module_AddOffsetText
                 ' and carried data below stays in range.
                 If xData.Count < 3 Then Continue For
 
-                ' The second value in xData is the type, the third is the data to carry over
-                Dim firstLine As String = xData(1).Value.ToString()
-                Dim secondLine As String = xData(2).Value.ToString()
+                ' The first value in xData is the type, the second is the data to carry over
+                Dim firstLine As String = xData(0).Value.ToString()
+                Dim secondLine As String = xData(1).Value.ToString()
 
                 ' Check if the first line is "OffsetLines"
                 If firstLine <> "OffsetLines" Then Continue For

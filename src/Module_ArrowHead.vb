@@ -98,7 +98,7 @@ Public Module Module_ArrowHead
             ' Open the Block table record Model space for write
             acBlkTblRec = acTrans.GetObject(acBlkTbl(BlockTableRecord.ModelSpace),
                                                 OpenMode.ForWrite)
-            AddLay(layerName)
+            AddLay(layerName, 4)
             ' Set the insertion point for the block
             Dim acPt3d As New Point3d(0, 0, 0)
             Dim ptgia1 As New Point3d(0, 0, 0)

@@ -9,7 +9,7 @@ Imports System.Linq
 ''' <summary>
 ''' Places a numbered MText label beside every "300 Fencing" chainage point.
 ''' </summary>
-Public Module Module_ChainageText_Fencing
+Partial Public Module Module_ChainageText_Fencing
 
     <CommandMethod("ChainageText_Fencing")>
     Public Sub ChainageText_Fencing()

@@ -76,7 +76,7 @@ Public Class Module_CriticalSlopeDelete
                     ' A point gives its own position. A Line tagged Line2D1 gives its start point,
                     ' and one tagged Line2D2 gives its end point. Z is dropped, so matching is
                     ' done in plan only.
-                    Case "Points2D"
+                    Case "Points 2D"
                         Dim pointEnt = TryCast(ent, DBPoint)
                         If pointEnt IsNot Nothing Then
                             pointsToMatch.Add(New Point2d(pointEnt.Position.X, pointEnt.Position.Y))

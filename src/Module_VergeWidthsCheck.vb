@@ -9,7 +9,7 @@ Public Module Module_VergeWidthsCheck
 
     <CommandMethod("VergeWidthsCheck")>
     Public Sub VergeWidthsCheck()
-        Dim acDoc As Document = Application.DocumentManager.MdiActiveDocument
+        Dim acDoc As Document = Core.Application.DocumentManager.MdiActiveDocument
         Dim acCurDb As Database = acDoc.Database
         Dim acEd As Editor = acDoc.Editor
 
