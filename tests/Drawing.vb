@@ -76,6 +76,13 @@ Public Module Drawing
         End Using
     End Function
 
+    ' Runs a command that sits behind the licence check: it prints the refusal and leaves the drawing as it was.
+    Public Sub AssertRefused(command As String)
+        Dim before = Run("LIST") & Db.Clayer.ToString()
+        Assert.Contains("Licence Spring Security Failed!", Run(command))
+        Assert.Equal(before, Run("LIST") & Db.Clayer.ToString())
+    End Sub
+
     Public Function Layer(name As String) As LayerTableRecord
         Using tr = Db.TransactionManager.StartTransaction()
             Dim lt As LayerTable = tr.GetObject(Db.LayerTableId, OpenMode.ForRead)
