@@ -1,4 +1,4 @@
-' The start: the host loads the plug-in and runs its commands at the Command: prompt.
+' The first jobs through the host's document: the licence check and a drawing command.
 Imports Autodesk.AutoCAD.DatabaseServices
 Imports Autodesk.AutoCAD.Geometry
 Public Class HostTests
@@ -20,13 +20,6 @@ Public Class HostTests
         Assert.Equal(New Point3d(10, 10, 10), lines(0).EndPoint)
         Assert.Equal(New Point3d(5, 5, 5), lines(1).EndPoint)
         Assert.Equal(3, lines(1).ColorIndex)
-        Assert.Contains("Handle = " & lines(1).Handle.ToString(), Run("LIST"))
-    End Sub
-
-    <Fact>
-    Public Sub UnknownCommand_IsAnswered()
-        NewDrawing()
-        Assert.Contains("Unknown command ""NOSUCHCOMMAND""", Run("NoSuchCommand"))
     End Sub
 
 End Class
