@@ -39,6 +39,8 @@ Public Module Host
             Next
         Next
         HostConsole.CommandRunner = AddressOf RunCommand
+        ' The explorer.exe stand-in is built beside the host.
+        Environment.SetEnvironmentVariable("PATH", HostFolder & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
         Loaded = True
     End Sub
 
