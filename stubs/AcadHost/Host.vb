@@ -18,6 +18,8 @@ Public Module Host
     Private ReadOnly Instances As New Dictionary(Of Type, Object)
     Private Loaded As Boolean
     Private ModalTimer As Timer
+    ' The modal form whose answer is awaited.
+    Private Asked As Form
 
     Sub Main()
         Load()
@@ -87,13 +89,16 @@ Public Module Host
     End Sub
 
     ' A form the plug-in shows with ShowDialog takes the next input line: an empty line presses its AcceptButton,
-    ' "*Cancel*" (or the end of input) closes it with Cancel, other text goes into its focused control.
+    ' "*Cancel*" (or the end of input) closes it with Cancel, other text goes into its focused control. The line is
+    ' awaited tick by tick, so a form closed on the screen ends its command at once and leaves the line to the next read.
     Private Sub FeedModalForm(sender As Object, e As EventArgs)
         Dim dialog = Windows.Forms.Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal)
         If dialog Is Nothing Then Return
-        ModalTimer.Stop()
-        Console.Out.Write(vbLf)
-        Dim line = HostConsole.ReadLine()
+        If dialog IsNot Asked Then Console.Out.Write(vbLf)
+        Asked = dialog
+        Dim line As String = Nothing
+        If Not HostConsole.TryReadLine(line) Then Return
+        Asked = Nothing
         If line Is Nothing OrElse line = "*Cancel*" Then
             dialog.DialogResult = DialogResult.Cancel
         ElseIf line = "" Then
@@ -101,7 +106,6 @@ Public Module Host
         ElseIf dialog.ActiveControl IsNot Nothing Then
             dialog.ActiveControl.Text = line
         End If
-        ModalTimer.Start()
     End Sub
 
     Private Sub RunCommand(name As String)

@@ -37,28 +37,33 @@ Namespace Autodesk.AutoCAD.ApplicationServices
             Return lines
         End Function
 
-        ' The line is echoed after its prompt, as in AutoCAD's command history, unless it was typed on a terminal.
+        ' A line being read while a form is open; when the form it was meant for closes first, the next read takes it.
+        Private Shared Reading As Task(Of String)
+
+        ' While a form is open its message loop must go on (modeless forms, timers), so the line is read on another thread.
         Public Shared Function ReadLine() As String
-            Dim line As String
+            Dim line As String = Nothing
+            Do Until TryReadLine(line, System.Windows.Forms.Application.OpenForms.Count = 0)
+                System.Windows.Forms.Application.DoEvents()
+            Loop
+            Return line
+        End Function
+
+        ' The next line, or False when none has come within 10 ms (unless wait). The line is echoed after its prompt,
+        ' as in AutoCAD's command history, unless it was typed on a terminal.
+        Public Shared Function TryReadLine(ByRef line As String, Optional wait As Boolean = False) As Boolean
             If Pending.Count > 0 Then
                 line = Pending(0)
                 Pending.RemoveAt(0)
             Else
-                line = ReadInput()
-                If line Is Nothing OrElse (Input Is Console.In AndAlso Not Console.IsInputRedirected) Then Return line
+                If Reading Is Nothing Then Reading = Task.Run(Function() Input.ReadLine())
+                If Not Reading.Wait(If(wait, -1, 10)) Then Return False
+                line = Reading.Result
+                Reading = Nothing
+                If line Is Nothing OrElse (Input Is Console.In AndAlso Not Console.IsInputRedirected) Then Return True
             End If
             Console.Out.Write(line)
-            Return line
-        End Function
-
-        ' While a form is open its message loop must go on (modeless forms, timers), so the line is read on another thread.
-        Private Shared Function ReadInput() As String
-            If System.Windows.Forms.Application.OpenForms.Count = 0 Then Return Input.ReadLine()
-            Dim reading = Task.Run(Function() Input.ReadLine())
-            Do Until reading.Wait(10)
-                System.Windows.Forms.Application.DoEvents()
-            Loop
-            Return reading.Result
+            Return True
         End Function
     End Class
 
