@@ -37,10 +37,10 @@ Namespace Autodesk.AutoCAD.ApplicationServices
             Return lines
         End Function
 
-        ' A line being read while a form is open; when the form it was meant for closes first, the next read takes it.
+        ' The read under way, on another thread; when the form it was meant for closes first, the next read takes it.
         Private Shared Reading As Task(Of String)
 
-        ' While a form is open its message loop must go on (modeless forms, timers), so the line is read on another thread.
+        ' While a form is open its message loop must go on (modeless forms, timers) until the line comes.
         Public Shared Function ReadLine() As String
             Dim line As String = Nothing
             Do Until TryReadLine(line, System.Windows.Forms.Application.OpenForms.Count = 0)
