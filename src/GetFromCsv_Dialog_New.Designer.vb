@@ -99,7 +99,7 @@ Partial Class GetFromCsv_Dialog_New
         '
         'Btn_GetCsv
         '
-        Me.Btn_GetCsv.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.Btn_GetCsv.DialogResult = System.Windows.Forms.DialogResult.None
         Me.Btn_GetCsv.Location = New System.Drawing.Point(19, 23)
         Me.Btn_GetCsv.Name = "Btn_GetCsv"
         Me.Btn_GetCsv.Size = New System.Drawing.Size(96, 46)

@@ -52,7 +52,7 @@ Public Class GetFromCsv_Dialog_New
         Try
             Dim loadedData As Dialog4ItemsData = saveManager.LoadData(filePath)
             ' The stored path is shown even if the file is gone. GetPathFromFile is set only when
-            ' the file exists, so pressing OK then saves an empty path.
+            ' the file exists, but OK saves the path shown, so it is tried again next time.
             Tb_CsvLocation.Text = loadedData.TextBoxValue_RichTextProperties
             ' ✅ Auto-load file if the path exists
             If Not String.IsNullOrWhiteSpace(loadedData.TextBoxValue_RichTextProperties) AndAlso
@@ -81,7 +81,7 @@ Public Class GetFromCsv_Dialog_New
 
         ' Only the path is written. TextBoxValue_ColourIndex takes its default of 0 here, not the
         ' 1 used by EnsureFileExists.
-        Dim richProps As New Dialog4ItemsData With {.TextBoxValue_RichTextProperties = GetPathFromFile}
+        Dim richProps As New Dialog4ItemsData With {.TextBoxValue_RichTextProperties = Tb_CsvLocation.Text}
 
         Dim filePath As String = GetSaveFilePath()
         saveManager.SaveData(richProps, filePath)
@@ -92,19 +92,19 @@ Public Class GetFromCsv_Dialog_New
 
     Private Sub Btn_GetCsv_Click(sender As Object, e As EventArgs) Handles Btn_GetCsv.Click
 
-        Dim openDialog As New OpenFileDialog()
-        openDialog.Filter = "CSV File|*.csv" ' Ensure .csv is the correct extension
-        openDialog.Title = "Select Earthworks CSV File"
+        Using openDialog As New OpenFileDialog()
+            openDialog.Filter = "CSV File|*.csv" ' Ensure .csv is the correct extension
+            openDialog.Title = "Select Earthworks CSV File"
 
-        Dim result As System.Windows.Forms.DialogResult = openDialog.ShowDialog()
-        ' Btn_GetCsv has DialogResult OK set in the designer, so clicking it would close this
-        ' form. Resetting to None keeps the dialog open after the file is picked or the picker is
-        ' cancelled.
-        Me.DialogResult = System.Windows.Forms.DialogResult.None
+            Dim result As System.Windows.Forms.DialogResult = openDialog.ShowDialog()
+            ' Btn_GetCsv sets no DialogResult, so this form stays open after the file is picked or the
+            ' picker is cancelled, and the loaded rows can be checked before OK.
+            Me.DialogResult = System.Windows.Forms.DialogResult.None
 
-        If result <> System.Windows.Forms.DialogResult.OK Then Exit Sub ' ✅ Exit if dialog is canceled
+            If result <> System.Windows.Forms.DialogResult.OK Then Exit Sub ' ✅ Exit if dialog is canceled
 
-        GetPathFromFile = openDialog.FileName
+            GetPathFromFile = openDialog.FileName
+        End Using
         Tb_CsvLocation.Text = GetPathFromFile ' ✅ Show the full path of the loaded file
         LoadCsvIntoGrid(GetPathFromFile)
     End Sub

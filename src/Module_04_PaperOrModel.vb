@@ -38,14 +38,14 @@ Public Module Module_04_PaperOrModel
         Dim tilemode As Integer = CInt(Core.Application.GetSystemVariable("TILEMODE")) '// 1 = yes, 0 = no
         Dim curVport As Integer = CInt(Core.Application.GetSystemVariable("CVPORT")) '// current viewport
 
-        ' And binds tighter than OrElse: model space means TILEMODE 1, or TILEMODE 0 with CVPORT
-        ' 1; everything else reports a paper space viewport.
-        If tilemode = 1 OrElse tilemode = 0 And curVport = 1 Then
+        ' And binds tighter than OrElse: model space means TILEMODE 1, or TILEMODE 0 with a
+        ' layout viewport current (CVPORT other than 1); CVPORT 1 is the paper space viewport.
+        If tilemode = 1 OrElse tilemode = 0 And curVport <> 1 Then
             '// in Model Space
             InModelSpace = True
             ed.WriteMessage(vbLf & "You are in model space.")
         Else
-            '// in Paper Space, in viewport(s)
+            '// in Paper Space itself
             InModelSpace = False
             ed.WriteMessage(vbLf & "You are in a paper space viewport.")
         End If

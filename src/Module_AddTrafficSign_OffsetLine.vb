@@ -43,9 +43,10 @@ Public Module Module_AddTrafficSign_OffsetLine
                     Dim xrec As Xrecord = CType(tr.GetObject(extDict.GetAt("Hazard"), OpenMode.ForRead), Xrecord)
 
                     Dim dataList As List(Of TypedValue) = xrec.Data.Cast(Of TypedValue).ToList()
-                    ' Only points whose Hazard xrecord holds the traffic-sign category as its
-                    ' second value are kept. Records with fewer than two values are skipped.
-                    If dataList.Count > 1 AndAlso dataList(1).Value.ToString() = "1200 Traffic Signs Or Signals" Then
+                    ' Only signs themselves (HazardObject) whose Hazard xrecord holds the traffic-sign
+                    ' category as its second value are kept, not the points placed for them. Records
+                    ' with fewer than two values are skipped.
+                    If dataList.Count > 1 AndAlso dataList(0).Value.ToString() = "HazardObject" AndAlso dataList(1).Value.ToString() = "1200 Traffic Signs Or Signals" Then
                         allHazardPoints.Add(dbPoint)
                     End If
                 Next

@@ -276,9 +276,9 @@ Public Module Module_AddWidthLines
                                                                                                                  End Function).ToList()
 
                     If candidates.Count > 0 Then
-                        ' The last remaining intersection, in the order IntersectWith returned
-                        ' them, becomes the far end of the width line.
-                        Dim farthestPt = candidates.Last()
+                        ' The remaining intersection farthest from the vertex becomes the far end of
+                        ' the width line, whatever order IntersectWith returned them in.
+                        Dim farthestPt = candidates.OrderBy(Function(p) p.DistanceTo(pt1)).Last()
                         Dim widthline As New Polyline()
                         ' The width line is built from X and Y only, so the vertex elevations are
                         ' not carried over.

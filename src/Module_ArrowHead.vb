@@ -59,8 +59,9 @@ Public Module Module_ArrowHead
                 End If
                 'define the insert point
                 Dim INSPt As Point3d = JigParentClass.InsPt
-                ' Create a block reference
-                Dim acBlkRef As New BlockReference(INSPt, acBlkTbl(BlockName_ArrowHead))
+                ' Create a block reference. The jig's point is in world coordinates, so it is taken
+                ' into the UCS first and basing the reference to the UCS puts it back on the pick.
+                Dim acBlkRef As New BlockReference(INSPt.TransformBy(acUCS.Inverse()), acBlkTbl(BlockName_ArrowHead))
                 'Base the block reference to UCS
                 acBlkRef.TransformBy(acDoc.CurrentUserCoordinateSystem)
                 ' Add the block reference to the current space

@@ -47,9 +47,11 @@ Public Module Module_ChainagePoints_Signs
                             Dim xrec = CType(tr.GetObject(dict.GetAt("Hazard"), OpenMode.ForRead), Xrecord)
                             Dim data = xrec.Data.Cast(Of TypedValue).ToList()
                             If data.Count > 1 Then
-                                ' Only an exact match on the second Hazard value selects a point.
-                                ' Points whose record has fewer than two values are ignored.
-                                If data(1).Value.ToString() = "1200 Traffic Signs Or Signals" Then
+                                ' Only a sign itself (HazardObject) with an exact match on the second
+                                ' Hazard value selects a point, not the points placed for signs by this
+                                ' or the offset command. Points whose record has fewer than two values
+                                ' are ignored.
+                                If data(0).Value.ToString() = "HazardObject" AndAlso data(1).Value.ToString() = "1200 Traffic Signs Or Signals" Then
                                     allDbPoints.Add(pointEntity)
                                 End If
                             End If

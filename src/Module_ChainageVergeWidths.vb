@@ -140,7 +140,7 @@ Public Module Module_ChainageVergeWidths
                                 Dim xRecN As Xrecord = New Xrecord()
                                 xRecN.Data = New ResultBuffer(
                                     New TypedValue(1, "ChainageText"),
-                                    New TypedValue(1, ID))
+                                    New TypedValue(1, ID.ToString()))
                                 dict2.SetAt("VergeWidths", xRecN)
                                 tr.AddNewlyCreatedDBObject(xRecN, True)
 

@@ -121,9 +121,8 @@ Public Module Module_CheckStartAndEnd
     End Sub
 
     ''' <summary>
-    ''' Returns the unit direction of the segment whose midpoint is nearest pt. Bulges are ignored,
-    ''' so an arc segment gives its chord direction. Falls back to (1,0) when there are fewer than
-    ''' two vertices.
+    ''' Returns the unit direction of the segment nearest pt. Bulges are ignored, so an arc segment
+    ''' gives its chord direction. Falls back to (1,0) when there are fewer than two vertices.
     ''' </summary>
     Private Function GetMainTangentAt(poly As Polyline, pt As Point3d) As Vector2d
         Dim minDist As Double = Double.MaxValue
@@ -133,8 +132,11 @@ Public Module Module_CheckStartAndEnd
         For i As Integer = 0 To poly.NumberOfVertices - 2
             Dim p0 As Point2d = poly.GetPoint2dAt(i)
             Dim p1 As Point2d = poly.GetPoint2dAt(i + 1)
-            Dim mid As New Point2d((p0.X + p1.X) / 2.0, (p0.Y + p1.Y) / 2.0)
-            Dim dist As Double = mid.GetDistanceTo(targetPt)
+            ' The distance is to the segment itself, so a long segment's far end beats a short
+            ' neighbour whose midpoint is nearer.
+            Dim seg As Vector2d = p1 - p0
+            Dim t As Double = If(seg.Length > 0, Math.Max(0.0, Math.Min(1.0, (targetPt - p0).DotProduct(seg) / (seg.Length * seg.Length))), 0.0)
+            Dim dist As Double = New Point2d(p0.X + seg.X * t, p0.Y + seg.Y * t).GetDistanceTo(targetPt)
             If dist < minDist Then
                 minDist = dist
                 Dim vec As Vector2d = p1 - p0

@@ -299,10 +299,12 @@ Public Class Module_DrarovioOutputModule
 
             ' Set the global variables
             WorkWid_OldFromDialog_Textbox = GetWidthOutput_W(WorkingWidth)
+            Offset_Width_VehicleInt = Lateral
             DrarovioAdvance = DrarovioAdv
             ChainageSt = StartChainage
             ChainageEd = EndChainage
             SetBack = SetBackValue
+            WorkWid_Text_Type = Containment
             WorkWid_Text_Widt = WorkingWidth
 
 
@@ -543,10 +545,11 @@ Public Class Module_DrarovioOutputModule
                             For Each splitObj As DBObject In splitCurves3
                                 If splitObj IsNot segmentCurve3 Then splitObj.Dispose()
                             Next
+                            offsetPoly3.Dispose()
                         Else
-                            offsetPoly3.Layer = LayerAll_Output
+                            offsetPoly3.Layer = LayerAll_WorkingWid
                             offsetPoly3.ColorIndex = 256
-                            offsetPoly3.ConstantWidth = 0.1
+                            offsetPoly3.ConstantWidth = 0
                             offsetPoly3.Linetype = "Dashed"
                             offsetPoly3.LinetypeScale = 1
                             btr3.AppendEntity(offsetPoly3)
@@ -687,6 +690,7 @@ Public Class Module_DrarovioOutputModule
                                 For Each splitObj As DBObject In splitCurves05
                                     If splitObj IsNot segmentCurve0_5 Then splitObj.Dispose()
                                 Next
+                                offsetPoly05.Dispose()
                             Else
                                 offsetPoly05.Layer = LayerAll_VehicleInt
                                 offsetPoly05.ColorIndex = 256

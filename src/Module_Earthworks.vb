@@ -144,6 +144,8 @@ Public Module Module_Earthworks
 
                         labelCounter += 1
 
+                    ElseIf widthLine IsNot Nothing Then
+                        widthLine.Dispose()
                     End If
                 Next
 

@@ -24,6 +24,7 @@ Public Module Module_EarthworksCheck
 
         ' ShowDialog blocks until the dialog closes, returning the button result.
         Dim hdp = form.ShowDialog()
+        form.Dispose()
 
         If hdp = System.Windows.Forms.DialogResult.OK Then
 

@@ -198,8 +198,9 @@ Public Module Module_GetBackPoints
         
         acEd.WriteMessage(vbLf & String.Format("Unique points after duplicate removal: {0}", uniquePoints.Count))
         
-        ' Step 4: Sort points by X coordinate (left to right)
-        uniquePoints = uniquePoints.OrderBy(Function(p) p.X).ThenBy(Function(p) p.Y).ToList()
+        ' Step 4: Sort points by their distance along the old SlopeTop, so the new one follows it
+        uniquePoints = uniquePoints.OrderBy(Function(p) acPolySlopeTop.GetDistAtPoint(
+          acPolySlopeTop.GetClosestPointTo(New Point3d(p.X, p.Y, acPolySlopeTop.Elevation), False))).ToList()
         
         ' Step 5: Create new combined polyline if we have enough points
         If uniquePoints.Count > 1 Then
@@ -217,6 +218,8 @@ Public Module Module_GetBackPoints
           newPolySlopeTop.ColorIndex = acPolySlopeTop.ColorIndex
           newPolySlopeTop.Layer = acPolySlopeTop.Layer
           newPolySlopeTop.Closed = acPolySlopeTop.Closed
+          newPolySlopeTop.Elevation = acPolySlopeTop.Elevation
+          newPolySlopeTop.Normal = acPolySlopeTop.Normal
           
           ' Make model space writable and add the new polyline to the drawing
           acBlkTblRec.UpgradeOpen()
@@ -279,6 +282,9 @@ Public Module Module_GetBackPoints
           
         Else
           acEd.WriteMessage(vbLf & "ERROR: Not enough points to create new polyline")
+          For Each acLine As Line In perpendicularLines
+            acLine.Dispose()
+          Next
         End If
 
         ' Save the changes

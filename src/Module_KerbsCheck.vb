@@ -23,6 +23,7 @@ Public Module Module_KerbsCheck
         Dim KerbsCheck_dialog As New KerbsCheck_Dialog
         ' The dialog is modal, and its counts are taken when it loads.
         Dim result = KerbsCheck_dialog.ShowDialog
+        KerbsCheck_dialog.Dispose()
         If result = DialogResult.OK Then
             Exit Sub
         End If

@@ -29,6 +29,7 @@ Public Module Module_PolyDimDelete
                 uniqueIDs.Add(tv.Value.ToString())
             End If
         Next
+        values.Dispose()
 
         If uniqueIDs.Count > 0 Then
             Return uniqueIDs(uniqueIDs.Count - 1)

@@ -35,7 +35,9 @@ Public Module Module_PolyDimFull_Drag
         If Not Module_LicenceCheckBool.LicenceSpring_CheckSecurity() Then
             ed.WriteMessage(vbLf & "Licence Spring Security Failed!")
         ElseIf Module_SecurityCheck.SecurityCheckResult() Then
-            ' Running object snaps are turned off so the dragged point is the raw cursor position.
+            ' Running object snaps are turned off so the dragged point is the raw cursor position,
+            ' and set back once the point is picked or the command stops for want of a polyline.
+            Dim osmode As Object = Application.GetSystemVariable("OSMODE")
             Application.SetSystemVariable("OSMODE", 0)
             ' The style, layer and ArrowHead block are created before use. Later code still checks
             ' for the style and block by name and skips them if they are missing.
@@ -67,12 +69,14 @@ Public Module Module_PolyDimFull_Drag
             Newper = ed.GetEntity(peo)
             If Newper.Status <> PromptStatus.OK Then
                 ed.WriteMessage(vbCrLf & "No polyline selected.")
+                Application.SetSystemVariable("OSMODE", osmode)
                 Return
             End If
 
             ' Drag the side and distance
             Dim myJig As New Jig_PolyDimFull_Drag()
             Dim ppr As PromptPointResult = myJig.StartJig()
+            Application.SetSystemVariable("OSMODE", osmode)
             If ppr.Status <> PromptStatus.OK Then
                 ed.WriteMessage(vbCrLf & "Jig canceled or failed.")
                 Return
@@ -155,38 +159,41 @@ Public Module Module_PolyDimFull_Drag
                 ' PolyMid is the same curve object as PolyIN, not a copy.
                 If offIN_Curves.Count > 0 Then PolyMid = DirectCast(offIN_Curves(0), Polyline)
 
-                ' Half the offset line's length gives the midpoint, so a 20 unit line puts the
-                ' text anchor 10 units along it.
-                Dim LineLength As Double = PolyMid.Length / 2
-                Dim midPoint As Point3d = PolyMid.GetPointAtDist(LineLength)
-                Dim param As Double = PolyMid.GetParameterAtDistance(LineLength)
-                Dim dir As Vector3d = PolyMid.GetFirstDerivative(param).GetNormal()
-                ' The rotation is in radians, as DBText expects. It comes from the tangent at the
-                ' midpoint, so the text follows the line there.
-                Dim lineRotation As Double = Math.Atan2(dir.Y, dir.X)
+                ' No offset curve means no line to carry the text, so the text is skipped too.
+                If PolyMid IsNot Nothing Then
+                    ' Half the offset line's length gives the midpoint, so a 20 unit line puts the
+                    ' text anchor 10 units along it.
+                    Dim LineLength As Double = PolyMid.Length / 2
+                    Dim midPoint As Point3d = PolyMid.GetPointAtDist(LineLength)
+                    Dim param As Double = PolyMid.GetParameterAtDistance(LineLength)
+                    Dim dir As Vector3d = PolyMid.GetFirstDerivative(param).GetNormal()
+                    ' The rotation is in radians, as DBText expects. It comes from the tangent at the
+                    ' midpoint, so the text follows the line there.
+                    Dim lineRotation As Double = Math.Atan2(dir.Y, dir.X)
 
-                Dim myText As New DBText()
-                myText.Height = If(TextHeight > 0, TextHeight, 1.0) ' Ensure a valid height
-                Dim ts As TextStyleTable = DirectCast(tr.GetObject(db.TextStyleTableId, OpenMode.ForRead), TextStyleTable)
-                If ts.Has("Simplex") Then
-                    myText.TextStyleId = ts("Simplex")
+                    Dim myText As New DBText()
+                    myText.Height = If(TextHeight > 0, TextHeight, 1.0) ' Ensure a valid height
+                    Dim ts As TextStyleTable = DirectCast(tr.GetObject(db.TextStyleTableId, OpenMode.ForRead), TextStyleTable)
+                    If ts.Has("Simplex") Then
+                        myText.TextStyleId = ts("Simplex")
+                        ts.Dispose()
+                    End If
+                    ' The text shows the length of the selected polyline, not of the offset line it
+                    ' sits on.
+                    myText.TextString = SelPoly.Length.ToString("F" & GetDecimals) & "m"
+                    myText.Layer = Lay1
+                    myText.Rotation = lineRotation
+                    myText.HorizontalMode = TextHorizontalMode.TextCenter
+                    myText.VerticalMode = TextVerticalMode.TextBase
+                    ' With TextCenter and TextBase the AlignmentPoint, not Position, fixes the text
+                    ' location. It sits TextOffset from the midpoint, at the line angle plus 90.
+                    myText.AlignmentPoint = PlrPt(midPoint, ToDeg(lineRotation) + 90, TextOffset)
+                    btr.AppendEntity(myText)
+                    tr.AddNewlyCreatedDBObject(myText, True)
+                    Module_AddxRecords.AddX_2No_RecordToObject(myText, "PolyDim", "Text", PolyDimID, tr)
+                    myText.Dispose()
                     ts.Dispose()
                 End If
-                ' The text shows the length of the selected polyline, not of the offset line it
-                ' sits on.
-                myText.TextString = SelPoly.Length.ToString("F" & GetDecimals) & "m"
-                myText.Layer = Lay1
-                myText.Rotation = lineRotation
-                myText.HorizontalMode = TextHorizontalMode.TextCenter
-                myText.VerticalMode = TextVerticalMode.TextBase
-                ' With TextCenter and TextBase the AlignmentPoint, not Position, fixes the text
-                ' location. It sits TextOffset from the midpoint, at the line angle plus 90.
-                myText.AlignmentPoint = PlrPt(midPoint, ToDeg(lineRotation) + 90, TextOffset)
-                btr.AppendEntity(myText)
-                tr.AddNewlyCreatedDBObject(myText, True)
-                Module_AddxRecords.AddX_2No_RecordToObject(myText, "PolyDim", "Text", PolyDimID, tr)
-                myText.Dispose()
-                ts.Dispose()
 
                 ' --- Arrows ---
                 If PolyIN IsNot Nothing Then
@@ -232,8 +239,8 @@ Public Module Module_PolyDimFull_Drag
                 End If
 
                 tr.Commit()
-                PolyMid.Dispose()
-                PolyIN.Dispose()
+                PolyMid?.Dispose()
+                PolyIN?.Dispose()
             End Using
         End If
     End Sub
@@ -265,7 +272,7 @@ Public Module Module_PolyDimFull_Drag
 
             ' Check if the entity is a polyline before we start dragging
             Using tr As Transaction = doc.Database.TransactionManager.StartTransaction()
-                TestPoly = TryCast(tr.GetObject(Newper.ObjectId, OpenMode.ForWrite), Polyline)
+                TestPoly = TryCast(tr.GetObject(Newper.ObjectId, OpenMode.ForRead), Polyline)
                 ' TryCast yields Nothing for any other entity type. The command prompt already
                 ' filters for Polyline.
                 If TestPoly Is Nothing Then
@@ -283,7 +290,7 @@ Public Module Module_PolyDimFull_Drag
                     Case PromptStatus.OK
                         Return myPR
                 End Select
-            Loop While myPR.Status <> PromptStatus.Cancel
+            Loop While myPR.Status = PromptStatus.OK
 
             Return myPR
         End Function

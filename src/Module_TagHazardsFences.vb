@@ -62,7 +62,7 @@ Public Module Module_TagHazardsFences
                 pl.ColorIndex = 256
 
                 'ADD xRecords
-                AddX_4No_RecordToObject(pl, "Hazard", "HazardObject", "300 Fencing", SelectedFeature, "No", tr)
+                AddX_4No_RecordToObject(pl, "Hazard", "HazardObject", "300 Fencing", SelectedFeature, SelectedMaterial, tr)
 
                 ' Commit changes
                 tr.Commit()

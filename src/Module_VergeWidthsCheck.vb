@@ -26,6 +26,7 @@ Public Module Module_VergeWidthsCheck
         Dim vergeDialog As New VergeWidths_Dialog_New()
         ' ShowDialog is modal, so the command waits here until the dialog closes.
         Dim result As System.Windows.Forms.DialogResult = vergeDialog.ShowDialog()
+        vergeDialog.Dispose()
 
         If result = System.Windows.Forms.DialogResult.OK Then
 

@@ -187,9 +187,9 @@ Public Class Module_VergeWidthsToCsv
     End Sub
 
     ''' <summary>
-    ''' DBText is trimmed. MText drops every {...} group including its text, so "{\fArial;1+250}"
-    ''' becomes "" and that label is skipped. Codes outside braces, such as \P, stay. Nesting is not
-    ''' tracked: "{a{b}c}" gives "c}".
+    ''' DBText is trimmed. MText keeps the text and drops the formatting: braces, codes with a value
+    ''' up to their semicolon (\fArial; \A1;) and two-character codes, with \P read as a space and
+    ''' \\ \{ \} as the character. So "{\fArial;1+250}\P" gives "1+250".
     ''' </summary>
     Private Function GetPlainText(ByVal entity As Entity) As String
         If TypeOf entity Is DBText Then
@@ -202,12 +202,19 @@ Public Class Module_VergeWidthsToCsv
 
             Dim i As Integer = 0
             While i < rawContents.Length
-                If rawContents(i) = "{"c Then
-                    i += 1
-                    While i < rawContents.Length AndAlso rawContents(i) <> "}"c
-                        i += 1
-                    End While
-                    If i < rawContents.Length Then i += 1 ' Skip closing brace
+                If rawContents(i) = "{"c OrElse rawContents(i) = "}"c Then
+                    i += 1 ' A brace only scopes formatting; the text inside is kept
+                ElseIf rawContents(i) = "\"c AndAlso i + 1 < rawContents.Length Then
+                    Dim code As Char = rawContents(i + 1)
+                    If code = "P"c Then plainText.Append(" "c)
+                    If "\{}".IndexOf(code) >= 0 Then plainText.Append(code)
+                    i += 2
+                    If "fFHCcTQWAp".IndexOf(code) >= 0 Then
+                        While i < rawContents.Length AndAlso rawContents(i) <> ";"c
+                            i += 1
+                        End While
+                        i += 1 ' Skip the semicolon
+                    End If
                 Else
                     plainText.Append(rawContents(i))
                     i += 1
@@ -302,7 +309,8 @@ Public Class Module_VergeWidthsToCsv
                 Dim meters As Double = 0
 
                 ' Parse the kilometer part
-                If Double.TryParse(parts(0), kilometers) AndAlso Double.TryParse(parts(1), meters) Then
+                If Double.TryParse(parts(0), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, kilometers) AndAlso
+                   Double.TryParse(parts(1), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, meters) Then
                     Return kilometers * 1000 + meters  ' Convert to total meters
                 End If
             End If
@@ -310,7 +318,7 @@ Public Class Module_VergeWidthsToCsv
 
         ' Try to parse as simple number
         Dim result As Double = 0.0
-        If Double.TryParse(cleaned, result) Then
+        If Double.TryParse(cleaned, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, result) Then
             Return result
         End If
 

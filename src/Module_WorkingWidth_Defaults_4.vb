@@ -28,6 +28,7 @@ Public Module Module_WorkingWidth_Defaults_4
                 ed.Regen()
 
             End If
+            formWWD4.Dispose()
 
         End If
 

@@ -43,8 +43,7 @@ Module Module_ddTextStyle
             ' existing style is left alone.
             If Not st.Has(Stylename) Then
                 str.Name = "Simplex"
-                ' The font is given by its .shx file name; the Arial style below gives its font
-                ' without an extension.
+                ' The font is given by its .shx file name, as the Arial style below gives its .ttf.
                 str.FileName = "Simplex.shx"
                 ' Width factor 1 keeps characters at their normal width.
                 str.XScale = 1
@@ -87,7 +86,7 @@ Module Module_ddTextStyle
 
             If Not st.Has(Stylename) Then
                 str.Name = Stylename
-                str.FileName = "Arial"
+                str.FileName = "arial.ttf"
                 str.XScale = 1
 
                 st.Add(str)
@@ -96,6 +95,7 @@ Module Module_ddTextStyle
             End If
 
             tr.Commit()
+            str.Dispose()
         End Using
     End Sub
 

@@ -406,8 +406,6 @@ Public Class PerpendicularDrawJig
         Dim doc As Document = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
         Dim db As Database = doc.Database
 
-        line_to_SlopeBack_Len = Point_SlopeTop.DistanceTo(Point_SlopeBack)
-
         ' Each redraw opens its own transaction and only reads. An AutoCAD exception aborts it and
         ' the function still returns True, so the preview shows whatever was drawn before the
         ' failure.
@@ -488,8 +486,11 @@ Public Class PerpendicularDrawJig
                         Poly_SlopeBack.IntersectWith(oppositeLine, Intersect.OnBothOperands, intersectionPoints, IntPtr.Zero, IntPtr.Zero)
                         ' Clean up
                         oppositeLine.Dispose()
+                        ' A miss leaves no slope-back point, so nothing from an earlier pick is kept.
+                        Point_SlopeBack = Point3d.Origin
                         If intersectionPoints.Count > 0 Then
                             Point_SlopeBack = intersectionPoints(0)
+                            line_to_SlopeBack_Len = Point_SlopeTop.DistanceTo(Point_SlopeBack)
                             Dim lineBack As New Line
                             lineBack.StartPoint = Point_SlopeTop
                             lineBack.EndPoint = Point_SlopeBack
@@ -497,9 +498,6 @@ Public Class PerpendicularDrawJig
                                 lineBack.ColorIndex = 1 ' Red line
                             Else
                                 lineBack.ColorIndex = 4
-                                ' Rise is top elevation minus back elevation, so a back that is
-                                ' higher gives a negative rise and a negative fall.
-                                slope_Height = Point_SlopeTop_3D.Z - Point_SlopeBack_3D.Z
                                 Dim txt1 As New MText ' Create new MText
                                 txt1.Contents = "Rise:  " + slope_Height.ToString("F2") ' Set text content
                                 txt1.TextHeight = 1 ' Set text height
@@ -580,6 +578,11 @@ Public Class PerpendicularDrawJig
                         draw.Geometry.WorldLine(Point_SlopeBack, Point_SlopeBack_3D)
                     End If
                 End If
+
+                ' Rise is top elevation minus back elevation, so a back that is higher gives a
+                ' negative rise and a negative fall. It is taken once this frame's 3D points are
+                ' found, so the saved labels match the final pick.
+                slope_Height = Point_SlopeTop_3D.Z - Point_SlopeBack_3D.Z
 
                 tr.Commit()
             Catch ex As Autodesk.AutoCAD.Runtime.Exception

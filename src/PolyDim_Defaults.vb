@@ -126,6 +126,7 @@ Public Module Module_PolyDim_Defaults
         If RunCode = True Then
             Dim dialog As New PolyDimDefaults
             Dim result As DialogResult = dialog.ShowDialog()
+            dialog.Dispose()
             If result = DialogResult.OK Then
                 ' Information has been saved through the Form'
             End If

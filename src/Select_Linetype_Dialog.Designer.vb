@@ -69,7 +69,7 @@ Partial Class Select_Linetype_Dialog
         '
         'Btn_SelectLinetype
         '
-        Me.Btn_SelectLinetype.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.Btn_SelectLinetype.DialogResult = System.Windows.Forms.DialogResult.None
         Me.Btn_SelectLinetype.Location = New System.Drawing.Point(23, 32)
         Me.Btn_SelectLinetype.Name = "Btn_SelectLinetype"
         Me.Btn_SelectLinetype.Size = New System.Drawing.Size(196, 23)

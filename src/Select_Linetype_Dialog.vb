@@ -21,12 +21,18 @@ Public Class Select_Linetype_Dialog
     End Sub
 
     ''' <summary>
-    ''' Btn_SelectLinetype has DialogResult OK, so this form closes with OK once the linetype picker
-    ''' returns, whatever was chosen there.
+    ''' The linetype last chosen in the picker; ObjectId.Null until one is.
+    ''' </summary>
+    Public Linetype As Autodesk.AutoCAD.DatabaseServices.ObjectId
+
+    ''' <summary>
+    ''' Btn_SelectLinetype sets no DialogResult, so this form stays open after the picker, and OK
+    ''' or Cancel here decides. A linetype chosen with OK there is kept in Linetype.
     ''' </summary>
     Private Sub Btn_SelectLinetype_Click(sender As Object, e As EventArgs) Handles Btn_SelectLinetype.Click
         Dim dlg As New Autodesk.AutoCAD.Windows.LinetypeDialog
         Dim res As System.Windows.Forms.DialogResult = dlg.ShowDialog()
+        If res = System.Windows.Forms.DialogResult.OK Then Linetype = dlg.Linetype
 
     End Sub
 End Class

@@ -23,6 +23,8 @@ Public Class SplashScreen
     ''' whichever comes first.
     ''' </summary>
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        ' The timer goes with the form, so it ticks no more once the form has closed.
+        closeTimer.Dispose()
         Me.Close()
     End Sub
 End Class

@@ -1,5 +1,7 @@
 Imports System.Runtime.InteropServices
 Imports System.IO
+Imports System.Security.Cryptography
+Imports System.Text
 Imports System.Xml.Serialization
 Imports Autodesk.AutoCAD.DatabaseServices
 Imports Autodesk.AutoCAD.ApplicationServices
@@ -52,7 +54,9 @@ Public Class UserValues_Dialog
         Try
             Dim data As Dialog4ItemsData = saveManager.LoadData(filePath)
             Tb_eMail.Text = data.Tb_eMail_Value
-            Tb_Pass.Text = data.Tb_Passl_Value
+            ' The password is stored encrypted for the current Windows user (DPAPI); an empty one as "".
+            Tb_Pass.Text = If(String.IsNullOrEmpty(data.Tb_Passl_Value), "", Encoding.UTF8.GetString(
+                ProtectedData.Unprotect(Convert.FromBase64String(data.Tb_Passl_Value), Nothing, DataProtectionScope.CurrentUser)))
 
         Catch ex As FileNotFoundException
             MessageBox.Show("File not found: " & ex.Message)
@@ -71,7 +75,8 @@ Public Class UserValues_Dialog
 
         Dim dialogData = New Dialog4ItemsData With {
             .Tb_eMail_Value = Tb_eMail.Text,
-            .Tb_Passl_Value = Tb_Pass.Text
+            .Tb_Passl_Value = If(Tb_Pass.Text = "", "", Convert.ToBase64String(
+                ProtectedData.Protect(Encoding.UTF8.GetBytes(Tb_Pass.Text), Nothing, DataProtectionScope.CurrentUser)))
         }
 
         Dim filePath As String = GetSaveFilePath()

@@ -108,7 +108,7 @@ Public Class WorkingWidth_Defaults_4_Dialog
             .TextBoxValue_Tb_Col_Output = SafeParse(Tb_Col_Output.Text, 1.0),
             .TextBoxValue_Tb_Col_WrkWid = SafeParse(Tb_Col_WrkWid.Text, 2.0),
             .TextBoxValue_Tb_Col_WrkWid_Trans = SafeParse(Tb_Col_Trans_WrkWid.Text, 30.0),
-            .TextBoxValue_Tb_Col_VehicI = SafeParse(Tb_Col_VhicInt.Text, 2.0),
+            .TextBoxValue_Tb_Col_VehicI = SafeParse(Tb_Col_VhicInt.Text, 3.0),
             .TextBoxValue_Tb_Col_VehicI_Trans = SafeParse(Tb_Col_Trans_VhicInt.Text, 30.0),
             .TextBoxValue_Tb_TextHeight = SafeParse(Tb_TextHeight.Text, 1.5),
             .TextBoxValue_Tb_TextOffset = SafeParse(Tb_TextOffset.Text, 1.0),
@@ -213,7 +213,7 @@ Public Class WorkingWidth_Defaults_4_Dialog
         Tb_Layer_WorkingWid.Text = "Working Width"
         Tb_Layer_VehicleInt.Text = "Vehicle Intrusion"
         Tb_Col_Output.Text = "1"
-        Tb_Col_WrkWid.Text = "6"
+        Tb_Col_WrkWid.Text = "2"
         Tb_Col_Trans_WrkWid.Text = "30"
         Tb_Col_VhicInt.Text = "3"
         Tb_Col_Trans_VhicInt.Text = "30"

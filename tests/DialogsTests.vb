@@ -80,6 +80,8 @@ Public Class DialogsTests
             Assert.Equal({"Barrier A", "100", "112.5", "3", "10", "N2", "W2", "1.3", "2.5"},
                          Enumerable.Range(2, 9).Select(Function(i) grid.Rows(0).Cells(i).Value.ToString()))
             Assert.Equal("Count: 2", Ctl(Of Label)(dlg, "Lbl_Count").Text)
+            ' Loading another CSV leaves the dialog open to check its rows.
+            Assert.Equal(DialogResult.None, Ctl(Of Button)(dlg, "Btn_GetCsv").DialogResult)
             Dim check = Ctl(Of Button)(dlg, "Btn_Check")
             check.PerformClick()
             Assert.All(grid.Rows.Cast(Of DataGridViewRow)(), Sub(r) Assert.True(CBool(r.Cells(0).Value)))
@@ -91,7 +93,7 @@ Public Class DialogsTests
     End Sub
 
     <Fact>
-    Public Sub GetFromCsvDialog_AGoneCsvLoadsNoRowsAndIsForgottenOnOk()
+    Public Sub GetFromCsvDialog_AGoneCsvLoadsNoRowsAndIsKeptOnOk()
         Dim csv = SavedCsv(NewDrawing(), "1,Barrier A,100,112.5,3,10,x,N2,W2,x,1.3,2.5")
         IO.File.Delete(csv)
         Using dlg As New GetFromCsv_Dialog_New()
@@ -101,7 +103,7 @@ Public Class DialogsTests
             Assert.Equal(0, Ctl(Of DataGridView)(dlg, "DataGridView1").Rows.Count)
             dlg.AcceptButton.PerformClick()
         End Using
-        Assert.Equal("", Module_GetXmlValue.GetXmlValue(IO.Path.Combine(Module_Locations.Fold_DialogSaves_Loc, "GetFromCsv_Dialog_New.xml"), "TextBoxValue_RichTextProperties"))
+        Assert.Equal(csv, Module_GetXmlValue.GetXmlValue(IO.Path.Combine(Module_Locations.Fold_DialogSaves_Loc, "GetFromCsv_Dialog_New.xml"), "TextBoxValue_RichTextProperties"))
     End Sub
 
     ' Rows whose start and end chainage texts (OutPut tags sharing an id) are already drawn leave the grid.

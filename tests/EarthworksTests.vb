@@ -101,6 +101,16 @@ Public Class EarthworksTests
         Assert.Equal(before, Run("LIST"))
     End Sub
 
+    ' SlopeTop starts square to the long first segment, at (95,0), beside the short second segment's midpoint.
+    <Fact>
+    Public Sub CheckStartAndEnd_TakesTheTangentOfTheSegmentUnderTheFoot()
+        NewDrawing()
+        Add(Pline(0, 0, 100, 0, 102, 10), "Alignment", "AlignmentMain")
+        Add(Pline(95, 5, 20, 5), "Alignment", "SlopeTop")
+        Add(Pline(10, 10, 50, 10), "Alignment", "SlopeBack")
+        Assert.Contains("SlopeTop  START: PASS", Run("CheckStartAndEnd"))
+    End Sub
+
     <Fact>
     Public Sub CheckStartAndEnd_ReportsAMissingLine()
         NewDrawing()
@@ -173,12 +183,16 @@ Public Class EarthworksTests
         NewDrawing()
         Assert.Contains("You are in model space.", Run("PaperOrModel"))
         Try
+            ' On a layout, a viewport's model space (CVPORT 2) is model space; CVPORT 1 is paper space itself.
             Autodesk.AutoCAD.ApplicationServices.Core.Application.SetSystemVariable("TILEMODE", 0)
+            Assert.Contains("You are in model space.", Run("PaperOrModel"))
+            Autodesk.AutoCAD.ApplicationServices.Core.Application.SetSystemVariable("CVPORT", 1)
             Dim printed = Run("PaperOrModel")
             Assert.Contains("You are in a paper space viewport.", printed)
             Assert.DoesNotContain("model space", printed)
         Finally
             Autodesk.AutoCAD.ApplicationServices.Core.Application.SetSystemVariable("TILEMODE", 1)
+            Autodesk.AutoCAD.ApplicationServices.Core.Application.SetSystemVariable("CVPORT", 2)
         End Try
         Assert.Empty(Entities(Of Entity)())
     End Sub

@@ -49,6 +49,19 @@ Public Class HazardsTests
         Assert.Equal(New Point3d(10, 6.25, 0), texts(0).AlignmentPoint)
     End Sub
 
+    ' The ray up from (10,5) crosses the comb's teeth at y 20, 15 and 10, in that order along the outline.
+    <Fact>
+    Public Sub AddWidthLines_EndsTheWidthAtTheFarthestCrossing()
+        NewDrawing()
+        Add(Pline(0, 0, 100, 0), "Alignment", "AlignmentMain")
+        Dim comb = Pline(10, 5, 20, 5, 20, 20, 0, 20, 0, 15, 15, 15, 15, 10, 0, 10, 0, 5)
+        comb.Closed = True
+        Add(comb, "Obstruction", "Trees", "Comb")
+        Marker(10, 5, "Trees", 1)
+        Run("AddWidthLines")
+        Assert.Equal(New Point2d(10, 20), Assert.Single(Entities(Of Polyline)("Hazards")).GetPoint2dAt(0))
+    End Sub
+
     <Fact>
     Public Sub AddWidthLines_StopsWithoutAlignmentMainOrAListedObstruction()
         NewDrawing()

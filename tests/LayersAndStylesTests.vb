@@ -114,7 +114,7 @@ Public Class LayersAndStylesTests
     Public Sub AddTextStyle_Arial_AddsTheStyle()
         NewDrawing()
         Run("AddTextStyle_Arial")
-        Assert.Equal("Arial", Rec(Db.TextStyleTableId, "Arial").FileName)
+        Assert.Equal("arial.ttf", Rec(Db.TextStyleTableId, "Arial").FileName)
     End Sub
 
     <Fact>

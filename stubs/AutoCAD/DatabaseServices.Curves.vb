@@ -177,6 +177,8 @@ Namespace Autodesk.AutoCAD.DatabaseServices
 
         Public Property Closed As Boolean
         Public Property Elevation As Double
+        ' Kept as given; the geometry here is always in the XY plane.
+        Public Property Normal As New Vector3d(0, 0, 1)
         Public Property Plinegen As Boolean
 
         Public Property ConstantWidth As Double

@@ -485,6 +485,10 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             Return CType(values.Clone(), TypedValue())
         End Function
 
+        ' The values are plain managed data, so there is nothing to free.
+        Public Sub Dispose()
+        End Sub
+
         Public Function GetEnumerator() As ResultBufferEnumerator
             Return New ResultBufferEnumerator(values)
         End Function

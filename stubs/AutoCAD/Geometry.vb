@@ -95,6 +95,11 @@ Namespace Autodesk.AutoCAD.Geometry
             Return DistanceTo(point) <= tolerance.EqualPoint
         End Function
 
+        ' Every Matrix3d here is the identity.
+        Public Function TransformBy(transform As Matrix3d) As Point3d
+            Return Me
+        End Function
+
         Public Shared Operator -(a As Point3d, b As Point3d) As Vector3d
             Return New Vector3d(a.X - b.X, a.Y - b.Y, a.Z - b.Z)
         End Operator
@@ -160,6 +165,10 @@ Namespace Autodesk.AutoCAD.Geometry
     ' Only the identity exists here: the UCS is always the world system.
     Public Structure Matrix3d
         Public Shared ReadOnly Property Identity As Matrix3d
+
+        Public Function Inverse() As Matrix3d
+            Return Me
+        End Function
     End Structure
 
     Public Structure Scale3d
