@@ -17,9 +17,7 @@ Module Mod_D_Output
 
         Dim DrarovioOutput_FromCsv As New Autodesk.Windows.RibbonButton
         With DrarovioOutput_FromCsv
-            ' Chr(13) + Chr(10) is the same line break as vbCrLf. The + joins strings here because
-            ' both sides are strings.
-            .Text = "DRAROVIO Design" & Chr(13) + Chr(10) & "from CSV"
+            .Text = "DRAROVIO Design" & vbCrLf & "from CSV"
             .ShowText = True
             .ShowImage = True
             .CommandParameter = "DrarovioOutput_FromCsv "
@@ -32,7 +30,7 @@ Module Mod_D_Output
 
         Dim DrarovioOutput_Manual As New Autodesk.Windows.RibbonButton
         With DrarovioOutput_Manual
-            .Text = "DRAROVIO Design" & Chr(13) + Chr(10) & "Manually"
+            .Text = "DRAROVIO Design" & vbCrLf & "Manually"
             .ShowText = True
             .ShowImage = True
             .CommandParameter = "DrarovioOutput_Manual "
@@ -45,7 +43,7 @@ Module Mod_D_Output
 
         Dim OutputManualSingleDelete As New Autodesk.Windows.RibbonButton
         With OutputManualSingleDelete
-            .Text = "Delete" & Chr(13) + Chr(10) & "Output"
+            .Text = "Delete" & vbCrLf & "Output"
             .ShowText = True
             .ShowImage = True
             .CommandParameter = "OutputManualSingleDelete "
@@ -58,7 +56,7 @@ Module Mod_D_Output
 
         Dim Output_Defaults As New Autodesk.Windows.RibbonButton
         With Output_Defaults
-            .Text = "Output" & Chr(13) + Chr(10) & "Defaults"
+            .Text = "Output" & vbCrLf & "Defaults"
             .ShowText = True
             .ShowImage = True
             ' This button runs the command WorkingWidth_Defaults_4, not a command named after its

@@ -161,8 +161,8 @@ Module Mod_D_TagObjects
         End With
 
 
-        Dim TagVerge_Type1 As New Autodesk.Windows.RibbonButton
-        With TagVerge_Type1
+        Dim TagMarkings1 As New Autodesk.Windows.RibbonButton
+        With TagMarkings1
             .Text = " Road Markings - Type 1"
             .ShowText = True
             .ShowImage = True
@@ -176,8 +176,8 @@ Module Mod_D_TagObjects
             .CommandHandler = New AdskCommandHandler
         End With
 
-        Dim TagVerge_Type2 As New Autodesk.Windows.RibbonButton
-        With TagVerge_Type2
+        Dim TagMarkings2 As New Autodesk.Windows.RibbonButton
+        With TagMarkings2
             .Text = " Road Markings - Type 2"
             .ShowText = True
             .ShowImage = True
@@ -189,8 +189,8 @@ Module Mod_D_TagObjects
             .CommandHandler = New AdskCommandHandler
         End With
 
-        Dim TagVerge_As As New Autodesk.Windows.RibbonButton
-        With TagVerge_As
+        Dim TagAlignmentBack As New Autodesk.Windows.RibbonButton
+        With TagAlignmentBack
             .Text = "  Tag Alignment - Back"
             .ShowText = True
             .ShowImage = True
@@ -223,12 +223,12 @@ Module Mod_D_TagObjects
         ' Items after the panel break go into the panel's slide-out part, which is shown only when
         ' the panel is expanded.
         panelSrc.Items.Add(New Autodesk.Windows.RibbonPanelBreak())
-        panelSrc.Items.Add(TagVerge_Type1)
+        panelSrc.Items.Add(TagMarkings1)
         ' Each row break puts the next button on a row of its own.
         panelSrc.Items.Add(New Autodesk.Windows.RibbonRowBreak())
-        panelSrc.Items.Add(TagVerge_Type2)
+        panelSrc.Items.Add(TagMarkings2)
         panelSrc.Items.Add(New Autodesk.Windows.RibbonRowBreak())
-        panelSrc.Items.Add(TagVerge_As)
+        panelSrc.Items.Add(TagAlignmentBack)
 
 
         panelSrc.Items.Add(New Autodesk.Windows.RibbonRowBreak())

@@ -15,19 +15,19 @@ Module Mod_D_VergeWidths
 
         ribTab.Panels.Add(RibPanel1FR)
 
-        Dim objRibItemSplitButton As RibbonButton
-        objRibItemSplitButton = New RibbonButton
-        objRibItemSplitButton.Text = "Verge" & vbCrLf & "Widths"
-        objRibItemSplitButton.ShowText = True
-        objRibItemSplitButton.ShowImage = True
+        Dim objRibItem2FR1 As RibbonButton
+        objRibItem2FR1 = New RibbonButton
+        objRibItem2FR1.Text = "Verge" & vbCrLf & "Widths"
+        objRibItem2FR1.ShowText = True
+        objRibItem2FR1.ShowImage = True
         ' The trailing space acts as Enter after the command name, the same as on the Earthworks
         ' buttons.
-        objRibItemSplitButton.CommandParameter = "VergeWidths "
-        objRibItemSplitButton.Image = Module_RibbonGetImage.getBitmap(My.Resources._07_D_VergeWidths_32)
-        objRibItemSplitButton.LargeImage = Module_RibbonGetImage.getBitmap(My.Resources._07_D_VergeWidths_32)
-        objRibItemSplitButton.Orientation = System.Windows.Controls.Orientation.Vertical
-        objRibItemSplitButton.Size = RibbonItemSize.Large
-        objRibItemSplitButton.CommandHandler = New AdskCommandHandler
+        objRibItem2FR1.CommandParameter = "VergeWidths "
+        objRibItem2FR1.Image = Module_RibbonGetImage.getBitmap(My.Resources._07_D_VergeWidths_32)
+        objRibItem2FR1.LargeImage = Module_RibbonGetImage.getBitmap(My.Resources._07_D_VergeWidths_32)
+        objRibItem2FR1.Orientation = System.Windows.Controls.Orientation.Vertical
+        objRibItem2FR1.Size = RibbonItemSize.Large
+        objRibItem2FR1.CommandHandler = New AdskCommandHandler
 
         Dim objRibItem2FR2 As RibbonButton
         objRibItem2FR2 = New RibbonButton
@@ -69,7 +69,7 @@ Module Mod_D_VergeWidths
         objRibItem2FR6.CommandHandler = New AdskCommandHandler
 
 
-        objRibPanel1FR.Items.Add(objRibItemSplitButton)
+        objRibPanel1FR.Items.Add(objRibItem2FR1)
         objRibPanel1FR.Items.Add(objRibItem2FR2)
         objRibPanel1FR.Items.Add(objRibItem2FR3)
         ' Only the check button goes to the slide-out part, which shows when the panel is

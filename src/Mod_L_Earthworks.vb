@@ -68,7 +68,7 @@ Module Mod_L_Earthworks
         ' The header does not follow the last entry picked. Clicking its top half always runs
         ' DeleteEarthworks, the same command as the first dropdown entry. If either
         ' CommandParameter changes, change the other to match.
-        Dim nuDelete As New RibbonSplitButton() With {
+        Dim mnuDelete As New RibbonSplitButton() With {
         .Text = "Delete" & vbNewLine & "Data",
         .ShowText = True,
         .ShowImage = True,
@@ -80,8 +80,8 @@ Module Mod_L_Earthworks
         .LargeImage = getBitmap(My.Resources._05_L_DeleteEarthworks_32),
         .CommandHandler = New AdskCommandHandler()
         }
-        nuDelete.Items.Add(mnuDeleteEarthworks)
-        nuDelete.Items.Add(mnuEarthworksConst)
+        mnuDelete.Items.Add(mnuDeleteEarthworks)
+        mnuDelete.Items.Add(mnuEarthworksConst)
 
 
         Dim mnuReportEarthworks As New RibbonButton() With {
@@ -138,7 +138,7 @@ Module Mod_L_Earthworks
         ' CSV export.
         rPnlSrc.Items.Add(New RibbonSeparator)
         rPnlSrc.Items.Add(mnuAdd)
-        rPnlSrc.Items.Add(nuDelete)
+        rPnlSrc.Items.Add(mnuDelete)
         rPnlSrc.Items.Add(New RibbonSeparator)
         rPnlSrc.Items.Add(mnuReportEarthworks)
         ' Items after the panel break appear only when the panel is expanded, not on the main row.

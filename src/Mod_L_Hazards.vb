@@ -63,8 +63,8 @@ Module Mod_L_Hazards
         ribPnlTagObj.Items.Add(ribBtn_DeleteHazards)
         ribPnlTagObj.Items.Add(New RibbonSeparator)
 
-        Dim ribBtn_LiftToCsv As New RibbonButton
-        With ribBtn_LiftToCsv
+        Dim ribBtn_HazardsToCsv As New RibbonButton
+        With ribBtn_HazardsToCsv
             .Text = "Hazards" & vbNewLine & "to .csv"
             .ShowText = True
             .ShowImage = True
@@ -77,7 +77,7 @@ Module Mod_L_Hazards
             .Size = RibbonItemSize.Large
             .CommandHandler = New AdskCommandHandler
         End With
-        ribPnlTagObj.Items.Add(ribBtn_LiftToCsv)
+        ribPnlTagObj.Items.Add(ribBtn_HazardsToCsv)
 
     End Sub
 End Module

@@ -28,7 +28,7 @@ Module Mod_L_Kerbs
             .CommandParameter = "TagKerb_NoKerb ",
             .Image = getBitmap(My.Resources._06_L_01_NoKerb_32),
             .LargeImage = getBitmap(My.Resources._06_L_01_NoKerb_32),
-            .Orientation = 1,
+            .Orientation = System.Windows.Controls.Orientation.Vertical,
             .Size = RibbonItemSize.Large
         }
         ' BtnCb1 to BtnCb6 are never added to the panel itself. They can only be reached through
@@ -42,7 +42,7 @@ Module Mod_L_Kerbs
             .CommandParameter = "TagKerb_ChannelLined ",
             .Image = getBitmap(My.Resources._06_L_02_NoKerb_32),
             .LargeImage = getBitmap(My.Resources._06_L_02_NoKerb_32),
-            .Orientation = 1,
+            .Orientation = System.Windows.Controls.Orientation.Vertical,
             .Size = RibbonItemSize.Large
         }
         BtnCb2.CommandHandler = New AdskCommandHandler()
@@ -54,7 +54,7 @@ Module Mod_L_Kerbs
             .CommandParameter = "TagKerb_ChannelUnlined ",
             .Image = getBitmap(My.Resources._06_L_03_NoKerb_32),
             .LargeImage = getBitmap(My.Resources._06_L_03_NoKerb_32),
-            .Orientation = 1,
+            .Orientation = System.Windows.Controls.Orientation.Vertical,
             .Size = RibbonItemSize.Large
         }
         BtnCb3.CommandHandler = New AdskCommandHandler()
@@ -66,7 +66,7 @@ Module Mod_L_Kerbs
             .CommandParameter = "TagKerb_Kerb100m ",
             .Image = getBitmap(My.Resources._06_L_04_NoKerb_32),
             .LargeImage = getBitmap(My.Resources._06_L_04_NoKerb_32),
-            .Orientation = 1,
+            .Orientation = System.Windows.Controls.Orientation.Vertical,
             .Size = RibbonItemSize.Large
         }
         BtnCb4.CommandHandler = New AdskCommandHandler()
@@ -78,7 +78,7 @@ Module Mod_L_Kerbs
             .CommandParameter = "TagKerb_KerbGr100mm ",
             .Image = getBitmap(My.Resources._06_L_05_NoKerb_32),
             .LargeImage = getBitmap(My.Resources._06_L_05_NoKerb_32),
-            .Orientation = 1,
+            .Orientation = System.Windows.Controls.Orientation.Vertical,
             .Size = RibbonItemSize.Large
         }
         BtnCb5.CommandHandler = New AdskCommandHandler()
@@ -90,7 +90,7 @@ Module Mod_L_Kerbs
             .CommandParameter = "TagKerb_KerbGr250mm ",
             .Image = getBitmap(My.Resources._06_L_06_NoKerb_32),
             .LargeImage = getBitmap(My.Resources._06_L_06_NoKerb_32),
-            .Orientation = 1,
+            .Orientation = System.Windows.Controls.Orientation.Vertical,
             .Size = RibbonItemSize.Large
         }
         BtnCb6.CommandHandler = New AdskCommandHandler()
@@ -104,7 +104,7 @@ Module Mod_L_Kerbs
             .ShowText = True,
             .ShowImage = True,
             .CommandParameter = "TagKerb_ChannelLined ",
-            .Orientation = 1,
+            .Orientation = System.Windows.Controls.Orientation.Vertical,
             .Size = RibbonItemSize.Large,
             .IsSynchronizedWithCurrentItem = False,
             .Image = getBitmap(My.Resources._06_L_Kerbs_32),
@@ -127,7 +127,7 @@ Module Mod_L_Kerbs
             .CommandParameter = "KerbsData ",
             .Image = getBitmap(My.Resources._06_L_Kerbs_AddData_32),
             .LargeImage = getBitmap(My.Resources._06_L_Kerbs_AddData_32),
-            .Orientation = 1,
+            .Orientation = System.Windows.Controls.Orientation.Vertical,
             .Size = RibbonItemSize.Large
         }
         BtnA1.CommandHandler = New AdskCommandHandler()
@@ -139,7 +139,7 @@ Module Mod_L_Kerbs
             .CommandParameter = "DeleteKerbs ",
             .Image = getBitmap(My.Resources._06_L_DeleteKerbs_32),
             .LargeImage = getBitmap(My.Resources._06_L_DeleteKerbs_32),
-            .Orientation = 1,
+            .Orientation = System.Windows.Controls.Orientation.Vertical,
             .Size = RibbonItemSize.Large
         }
         BtnA2.CommandHandler = New AdskCommandHandler()
@@ -151,12 +151,12 @@ Module Mod_L_Kerbs
             .CommandParameter = "KerbsToCsv ",
             .Image = getBitmap(My.Resources._06_L_KerbsToCsv_32),
             .LargeImage = getBitmap(My.Resources._06_L_KerbsToCsv_32),
-            .Orientation = 1,
+            .Orientation = System.Windows.Controls.Orientation.Vertical,
             .Size = RibbonItemSize.Large
         }
         BtnA3.CommandHandler = New AdskCommandHandler()
 
-        ' Orientation 0 puts the text beside the image, unlike the vertical (1) buttons above.
+        ' Horizontal puts the text beside the image, unlike the vertical buttons above.
         Dim BtnA4 As New RibbonButton With {
             .Text = "  Kerbs check",
             .ShowText = True,
@@ -164,7 +164,7 @@ Module Mod_L_Kerbs
             .CommandParameter = "KerbsCheck ",
             .Image = getBitmap(My.Resources._06_L_01_NoKerb_32),
             .LargeImage = getBitmap(My.Resources._06_L_01_NoKerb_32),
-            .Orientation = 0,
+            .Orientation = System.Windows.Controls.Orientation.Horizontal,
             .Size = RibbonItemSize.Large
         }
         BtnA4.CommandHandler = New AdskCommandHandler()

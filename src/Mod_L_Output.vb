@@ -27,7 +27,7 @@ Module Mod_L_Output
             .CommandParameter = "DrarovioOutput_FromCsv ",
             .Image = getBitmap(My.Resources._07_L_OutputFromCsv_32),
             .LargeImage = getBitmap(My.Resources._07_L_OutputFromCsv_32),
-            .Orientation = 1,
+            .Orientation = System.Windows.Controls.Orientation.Vertical,
             .Size = RibbonItemSize.Large
         }
         BtnA.CommandHandler = New AdskCommandHandler()
@@ -39,7 +39,7 @@ Module Mod_L_Output
             .CommandParameter = "DrarovioOutput_Manual ",
             .Image = getBitmap(My.Resources._07_L_PointToSingle_32),
             .LargeImage = getBitmap(My.Resources._07_L_PointToSingle_32),
-            .Orientation = 1,
+            .Orientation = System.Windows.Controls.Orientation.Vertical,
             .Size = RibbonItemSize.Large
         }
         BtnB.CommandHandler = New AdskCommandHandler()
@@ -51,7 +51,7 @@ Module Mod_L_Output
            .CommandParameter = "OutputManualSingleDelete ",
            .Image = getBitmap(My.Resources._07_L_PointToLength_Delete_32),
            .LargeImage = getBitmap(My.Resources._07_L_PointToLength_Delete_32),
-           .Orientation = 1,
+           .Orientation = System.Windows.Controls.Orientation.Vertical,
            .Size = RibbonItemSize.Large
        }
         BtnC.CommandHandler = New AdskCommandHandler()
@@ -65,7 +65,7 @@ Module Mod_L_Output
           .CommandParameter = "WorkingWidth_Defaults_4 ",
           .Image = getBitmap(My.Resources._07_L_DefaultsOutput_Colour_32),
           .LargeImage = getBitmap(My.Resources._07_L_DefaultsOutput_Colour_32),
-          .Orientation = 1,
+          .Orientation = System.Windows.Controls.Orientation.Vertical,
           .Size = RibbonItemSize.Large
       }
         BtnD.CommandHandler = New AdskCommandHandler()

@@ -25,7 +25,7 @@ Module Mod_L_VergeWidths
             .CommandParameter = "VergeWidths ",
             .Image = getBitmap(My.Resources._07_L_VergeWidths_32),
             .LargeImage = getBitmap(My.Resources._07_L_VergeWidths_32),
-            .Orientation = 1,
+            .Orientation = System.Windows.Controls.Orientation.Vertical,
             .Size = RibbonItemSize.Large
         }
         BtnA1.CommandHandler = New AdskCommandHandler()
@@ -37,7 +37,7 @@ Module Mod_L_VergeWidths
            .CommandParameter = "DeleteVergeWidths ",
            .Image = getBitmap(My.Resources._07_L_DeleteVergeWidths_32),
            .LargeImage = getBitmap(My.Resources._07_L_DeleteVergeWidths_32),
-           .Orientation = 1,
+           .Orientation = System.Windows.Controls.Orientation.Vertical,
            .Size = RibbonItemSize.Large
        }
         BtnA2.CommandHandler = New AdskCommandHandler()
@@ -49,13 +49,13 @@ Module Mod_L_VergeWidths
            .CommandParameter = "VergeWidthsToCsv ",
            .Image = getBitmap(My.Resources._07_L_ReportToCsv_32),
            .LargeImage = getBitmap(My.Resources._07_L_ReportToCsv_32),
-           .Orientation = 1,
+           .Orientation = System.Windows.Controls.Orientation.Vertical,
            .Size = RibbonItemSize.Large
        }
         BtnA3.CommandHandler = New AdskCommandHandler()
 
-        ' Orientation 0 puts the text beside the image, matching Kerbs check; the buttons above
-        ' use 1, which puts the text below.
+        ' Horizontal puts the text beside the image, matching Kerbs check; the buttons above
+        ' are vertical, which puts the text below.
         Dim BtnA4 As New RibbonButton With {
            .Text = "  Verge Widths check",
            .ShowText = True,
@@ -63,7 +63,7 @@ Module Mod_L_VergeWidths
            .CommandParameter = "VergeWidthsCheck ",
            .Image = getBitmap(My.Resources._06_L_VergeWidths_Check_32),
            .LargeImage = getBitmap(My.Resources._06_L_VergeWidths_Check_32),
-           .Orientation = 0,
+           .Orientation = System.Windows.Controls.Orientation.Horizontal,
            .Size = RibbonItemSize.Large
        }
         BtnA4.CommandHandler = New AdskCommandHandler()
