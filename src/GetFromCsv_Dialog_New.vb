@@ -33,7 +33,7 @@ Public Class GetFromCsv_Dialog_New
     Private Function GetSaveFilePath() As String
         ' The save file is named after the form's Name, so renaming the form starts again from a
         ' new default file.
-        Dim formName As String = Me.Name.ToString & ".xml" ' e.g. "GetFromCsv_Dialog_New.xml"
+        Dim formName As String = Me.Name & ".xml" ' e.g. "GetFromCsv_Dialog_New.xml"
         Return Path.Combine(Module_Locations.Fold_DialogSaves_Loc, formName)
     End Function
 
@@ -110,7 +110,7 @@ Public Class GetFromCsv_Dialog_New
     End Sub
 
     Private Sub LoadCsvIntoGrid(filePath As String)
-        Dim logLines As New List(Of String)
+        Dim csvLines As New List(Of String)
 
         ' FileShare.ReadWrite lets the file be read while another program still has it open for
         ' writing.
@@ -118,7 +118,7 @@ Public Class GetFromCsv_Dialog_New
           reader As StreamReader = New StreamReader(stream)
 
             While Not reader.EndOfStream
-                logLines.Add(reader.ReadLine())
+                csvLines.Add(reader.ReadLine())
             End While
         End Using
         DataGridView1.Rows.Clear()
@@ -166,10 +166,10 @@ Public Class GetFromCsv_Dialog_New
         DataGridView1.Columns("Set-back of DRAROVIO").FillWeight = 12
 
         ' === Parse Data Rows ===
-        For i As Integer = 5 To logLines.Count - 1
-            Dim Ln_ As String = logLines(i)
-            If String.IsNullOrWhiteSpace(Ln_) Then Exit For
-            Dim fields = Ln_.Split(","c)
+        For i As Integer = 5 To csvLines.Count - 1
+            Dim line As String = csvLines(i)
+            If String.IsNullOrWhiteSpace(line) Then Exit For
+            Dim fields = line.Split(","c)
 
             If fields.Length > 0 Then
                 Dim countValue As String = fields(0).Trim()

@@ -32,9 +32,9 @@ Public Module Module_Dialog_Bools
     End Sub
 
 
-    Public Sub UpdateLabel_Bool(ByRef label As Label, TruFalse As Boolean)
+    Public Sub UpdateLabel_Bool(ByRef label As Label, value As Boolean)
 
-        If TruFalse Then
+        If value Then
             label.Text = "True"
             label.ForeColor = Drawing.Color.Green
         Else
@@ -49,9 +49,9 @@ Public Module Module_Dialog_Bools
     ''' The meaning is inverted: True marks a problem and shows red "Fail", while False shows green
     ''' "Ok".
     ''' </summary>
-    Public Sub UpdateLabel_OkFail(ByRef label As Label, TruFalse As Boolean)
+    Public Sub UpdateLabel_OkFail(ByRef label As Label, failed As Boolean)
 
-        If TruFalse Then
+        If failed Then
             label.Text = "Fail"
             label.ForeColor = Drawing.Color.Red
         Else
@@ -97,7 +97,7 @@ Public Module Module_Dialog_Bools
                                 ' Iterate through the xRecord data to check for the name of the scenario
                                 For Each tv As TypedValue In acXrec.Data
                                     ' Check if the value is of type string (code 1)
-                                    If tv.TypeCode = 1 Then
+                                    If tv.TypeCode = DxfCode.Text Then
                                         ' Check if the value matches the specified name (searching the XDATA)
                                         Dim stringValue As String = tv.Value.ToString()
                                         If stringValue = ValueName Then
@@ -161,7 +161,7 @@ Public Module Module_Dialog_Bools
 
                                 ' Search the data of the object for my VALUE
                                 For Each tv As TypedValue In objXrecord.Data
-                                    If tv.TypeCode = 1 AndAlso tv.Value.ToString() = ValueName Then
+                                    If tv.TypeCode = DxfCode.Text AndAlso tv.Value.ToString() = ValueName Then
 
                                         For i As Integer = 0 To acPoly.NumberOfVertices - 1
                                             Dim Z As Double = acPoly.GetPoint3dAt(i).Z
@@ -238,7 +238,7 @@ Public Module Module_Dialog_Bools
                                 ' Iterate through the xRecord data to check for the name of the scenario
                                 For Each tv As TypedValue In acXrec.Data
                                     ' Check if the value is of type string (code 1)
-                                    If tv.TypeCode = 1 Then
+                                    If tv.TypeCode = DxfCode.Text Then
                                         ' Check if the value matches the specified name (searching the XDATA)
                                         Dim stringValue As String = tv.Value.ToString()
                                         If stringValue = ValueName Then

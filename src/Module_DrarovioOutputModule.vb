@@ -259,7 +259,6 @@ Public Class Module_DrarovioOutputModule
         For Each rowNum As Double In rowNumbers
             ' Find the matching row in csvLines
             Dim dataRowIndex As Integer = -1
-            Dim matchedLine As String
 
             ' Skip header rows (start at line 5, index 4)
             For i As Integer = 4 To csvLines.Count - 1
@@ -284,8 +283,7 @@ Public Class Module_DrarovioOutputModule
                 Continue For
             End If
 
-            matchedLine = csvLines(dataRowIndex)
-            Dim parts() As String = matchedLine.Split(","c)
+            Dim parts() As String = csvLines(dataRowIndex).Split(","c)
 
             ' Use SafeParse_St for string values and SafeParse for double values
             Dim StartChainage As Double = Module_SafeParse.SafeParse(If(parts.Length > 2, parts(2), ""), 15)
@@ -631,41 +629,41 @@ Public Class Module_DrarovioOutputModule
                     ' Also offsets from the barrier line, so the intrusion line sits SetBack plus
                     ' Offset_Width_VehicleInt from the centreline.
                     Dim offsetCurves2 = offsetPoly.GetOffsetCurves(-Offset_Width_VehicleInt)
-                    Dim segmentCurve0_5 As Polyline = Nothing
-                    Dim offsetPoly05 As Polyline = Nothing
+                    Dim segmentCurveVI As Polyline = Nothing
+                    Dim offsetPolyVI As Polyline = Nothing
                     If offsetCurves2 IsNot Nothing AndAlso offsetCurves2.Count > 0 Then
-                        offsetPoly05 = TryCast(offsetCurves2(0), Polyline)
-                        If offsetPoly05 IsNot Nothing Then
+                        offsetPolyVI = TryCast(offsetCurves2(0), Polyline)
+                        If offsetPolyVI IsNot Nothing Then
                             ' Find closest points on offset polyline (based on POINT1 geometry)
-                            Dim startPointOnOffset05 = offsetPoly05.GetClosestPointTo(startPoint, False)
-                            Dim endPointOnOffset05 = offsetPoly05.GetClosestPointTo(endPoint, False)
+                            Dim startPointOnOffsetVI = offsetPolyVI.GetClosestPointTo(startPoint, False)
+                            Dim endPointOnOffsetVI = offsetPolyVI.GetClosestPointTo(endPoint, False)
                             'Split only the offset polyline to isolate the target segment
-                            Dim splitPoints05 As New Point3dCollection()
-                            splitPoints05.Add(startPointOnOffset05)
-                            splitPoints05.Add(endPointOnOffset05)
-                            Dim splitCurves05 = offsetPoly05.GetSplitCurves(splitPoints05)
+                            Dim splitPointsVI As New Point3dCollection()
+                            splitPointsVI.Add(startPointOnOffsetVI)
+                            splitPointsVI.Add(endPointOnOffsetVI)
+                            Dim splitCurvesVI = offsetPolyVI.GetSplitCurves(splitPointsVI)
 
 
-                            If splitCurves05.Count < 2 Then
-                                'Keep segmentCurve0_5 nothing
+                            If splitCurvesVI.Count < 2 Then
+                                'Keep segmentCurveVI nothing
                             Else
                                 'Determine valid parameter range for the target segment
-                                Dim param05A = offsetPoly05.GetParameterAtPoint(startPointOnOffset05)
-                                Dim param05B = offsetPoly05.GetParameterAtPoint(endPointOnOffset05)
-                                Dim startParam05 As Double = Math.Min(param05A, param05B)
-                                Dim endParam05 As Double = Math.Max(param05A, param05B)
+                                Dim paramVIA = offsetPolyVI.GetParameterAtPoint(startPointOnOffsetVI)
+                                Dim paramVIB = offsetPolyVI.GetParameterAtPoint(endPointOnOffsetVI)
+                                Dim startParamVI As Double = Math.Min(paramVIA, paramVIB)
+                                Dim endParamVI As Double = Math.Max(paramVIA, paramVIB)
                                 'Find the split segment between the points
-                                For Each splitObj As DBObject In splitCurves05
+                                For Each splitObj As DBObject In splitCurvesVI
                                     Dim split = TryCast(splitObj, Polyline)
                                     If split IsNot Nothing AndAlso split.Length > 0.001 Then
                                         Try
                                             'Check if a point near the middle of the curve maps within the parameter range
                                             Dim midPoint = split.GetPointAtDist(split.Length / 2)
-                                            Dim closestMid = offsetPoly05.GetClosestPointTo(midPoint, False)
-                                            Dim paramMid = offsetPoly05.GetParameterAtPoint(closestMid)
+                                            Dim closestMid = offsetPolyVI.GetClosestPointTo(midPoint, False)
+                                            Dim paramMid = offsetPolyVI.GetParameterAtPoint(closestMid)
                                             'Check using parameter range
-                                            If paramMid > startParam05 AndAlso paramMid < endParam05 Then
-                                                segmentCurve0_5 = split
+                                            If paramMid > startParamVI AndAlso paramMid < endParamVI Then
+                                                segmentCurveVI = split
                                             End If
                                         Catch
                                             'Skip if point cannot be evaluated
@@ -673,33 +671,33 @@ Public Class Module_DrarovioOutputModule
                                     End If
                                 Next
                             End If
-                            'Process TARGET SEGMENT from the offsetPoly05
-                            Dim btr05 = CType(trl.GetObject(db.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord)
+                            'Process TARGET SEGMENT from the offsetPolyVI
+                            Dim btrVI = CType(trl.GetObject(db.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord)
                             ' If the trimmed curve exists, finalize only it; else, fallback to using the offset curve
-                            If segmentCurve0_5 IsNot Nothing Then
-                                segmentCurve0_5.Layer = LayerAll_VehicleInt
-                                segmentCurve0_5.ColorIndex = 256
-                                segmentCurve0_5.ConstantWidth = 0
-                                segmentCurve0_5.Linetype = "Dashed"
-                                segmentCurve0_5.LinetypeScale = 1
-                                segmentCurve0_5.Plinegen = True
-                                btr05.AppendEntity(segmentCurve0_5)
-                                trl.AddNewlyCreatedDBObject(segmentCurve0_5, True)
+                            If segmentCurveVI IsNot Nothing Then
+                                segmentCurveVI.Layer = LayerAll_VehicleInt
+                                segmentCurveVI.ColorIndex = 256
+                                segmentCurveVI.ConstantWidth = 0
+                                segmentCurveVI.Linetype = "Dashed"
+                                segmentCurveVI.LinetypeScale = 1
+                                segmentCurveVI.Plinegen = True
+                                btrVI.AppendEntity(segmentCurveVI)
+                                trl.AddNewlyCreatedDBObject(segmentCurveVI, True)
                                 'Add x_2no Record to object
-                                Module_AddxRecords.AddX_2No_RecordToObject(segmentCurve0_5, "OutPut", "PLACEHOLDER_LINE", NewObjectId, trl)
-                                For Each splitObj As DBObject In splitCurves05
-                                    If splitObj IsNot segmentCurve0_5 Then splitObj.Dispose()
+                                Module_AddxRecords.AddX_2No_RecordToObject(segmentCurveVI, "OutPut", "PLACEHOLDER_LINE", NewObjectId, trl)
+                                For Each splitObj As DBObject In splitCurvesVI
+                                    If splitObj IsNot segmentCurveVI Then splitObj.Dispose()
                                 Next
-                                offsetPoly05.Dispose()
+                                offsetPolyVI.Dispose()
                             Else
-                                offsetPoly05.Layer = LayerAll_VehicleInt
-                                offsetPoly05.ColorIndex = 256
-                                offsetPoly05.ConstantWidth = 0
-                                offsetPoly05.Linetype = "Dashed"
-                                offsetPoly05.LinetypeScale = 1
-                                btr05.AppendEntity(offsetPoly05)
-                                trl.AddNewlyCreatedDBObject(offsetPoly05, True)
-                                For Each splitObj As DBObject In splitCurves05
+                                offsetPolyVI.Layer = LayerAll_VehicleInt
+                                offsetPolyVI.ColorIndex = 256
+                                offsetPolyVI.ConstantWidth = 0
+                                offsetPolyVI.Linetype = "Dashed"
+                                offsetPolyVI.LinetypeScale = 1
+                                btrVI.AppendEntity(offsetPolyVI)
+                                trl.AddNewlyCreatedDBObject(offsetPolyVI, True)
+                                For Each splitObj As DBObject In splitCurvesVI
                                     splitObj.Dispose()
                                 Next
                             End If
@@ -719,7 +717,7 @@ Public Class Module_DrarovioOutputModule
 
 
                     'Build up the Hatch using the vehicle intrusion line + the barrier line
-                    Dim xCurve As Polyline = If(segmentCurve0_5 IsNot Nothing, segmentCurve0_5, offsetPoly05)
+                    Dim xCurve As Polyline = If(segmentCurveVI IsNot Nothing, segmentCurveVI, offsetPolyVI)
                     Dim yCurve As Polyline = If(segmentCurve2 IsNot Nothing, segmentCurve2, offsetPoly)
 
                     If xCurve IsNot Nothing AndAlso yCurve IsNot Nothing Then
@@ -805,41 +803,41 @@ Public Class Module_DrarovioOutputModule
 
 
                 ' --- Step 2.7: Create a combined offset polyline and hatch ---
-                Dim yxCurve As Polyline = If(segmentCurve3 IsNot Nothing, segmentCurve3, offsetPoly3)
-                Dim xyCurve As Polyline = If(segmentCurve2 IsNot Nothing, segmentCurve2, offsetPoly)
+                Dim workingWidthCurve As Polyline = If(segmentCurve3 IsNot Nothing, segmentCurve3, offsetPoly3)
+                Dim barrierCurve As Polyline = If(segmentCurve2 IsNot Nothing, segmentCurve2, offsetPoly)
 
-                If yxCurve IsNot Nothing AndAlso xyCurve IsNot Nothing Then
+                If workingWidthCurve IsNot Nothing AndAlso barrierCurve IsNot Nothing Then
                     Try
                         ' Create a new polyline to combine the barrier line and the working width line
                         Dim combinedPoly2 As New Polyline()
                         Dim vertexIndex2 As Integer = 0
 
                         ' --- Step 1: Add all vertices from the barrier line ---
-                        For i As Integer = 0 To xyCurve.NumberOfVertices - 1
-                            Dim vertexPoint = xyCurve.GetPoint3dAt(i)
-                            Dim bulge = If(i = xyCurve.NumberOfVertices - 1, 0, xyCurve.GetBulgeAt(i))
+                        For i As Integer = 0 To barrierCurve.NumberOfVertices - 1
+                            Dim vertexPoint = barrierCurve.GetPoint3dAt(i)
+                            Dim bulge = If(i = barrierCurve.NumberOfVertices - 1, 0, barrierCurve.GetBulgeAt(i))
                             combinedPoly2.AddVertexAt(vertexIndex2, New Point2d(vertexPoint.X, vertexPoint.Y), bulge, 0, 0)
                             vertexIndex2 += 1
                         Next
 
                         ' --- Step 2: Add all vertices from the working width line, checking which end is closest ---
-                        Dim distToEndPoint2 = xyCurve.EndPoint.DistanceTo(yxCurve.EndPoint)
-                        Dim distToStartPoint2 = xyCurve.EndPoint.DistanceTo(yxCurve.StartPoint)
+                        Dim distToEndPoint2 = barrierCurve.EndPoint.DistanceTo(workingWidthCurve.EndPoint)
+                        Dim distToStartPoint2 = barrierCurve.EndPoint.DistanceTo(workingWidthCurve.StartPoint)
 
                         If distToEndPoint2 <= distToStartPoint2 Then
                             ' Closest to the EndPoint, so draw in reverse
-                            For i As Integer = yxCurve.NumberOfVertices - 1 To 0 Step -1
-                                Dim vertexPoint = yxCurve.GetPoint3dAt(i)
+                            For i As Integer = workingWidthCurve.NumberOfVertices - 1 To 0 Step -1
+                                Dim vertexPoint = workingWidthCurve.GetPoint3dAt(i)
                                 ' Reverse the bulge factor: use negative of previous segment's bulge
-                                Dim bulge = If(i = 0, 0, -yxCurve.GetBulgeAt(i - 1))
+                                Dim bulge = If(i = 0, 0, -workingWidthCurve.GetBulgeAt(i - 1))
                                 combinedPoly2.AddVertexAt(vertexIndex2, New Point2d(vertexPoint.X, vertexPoint.Y), bulge, 0, 0)
                                 vertexIndex2 += 1
                             Next
                         Else
                             ' Closest to the StartPoint, so draw normally
-                            For i As Integer = 0 To yxCurve.NumberOfVertices - 1
-                                Dim vertexPoint = yxCurve.GetPoint3dAt(i)
-                                Dim bulge = If(i = yxCurve.NumberOfVertices - 1, 0, yxCurve.GetBulgeAt(i))
+                            For i As Integer = 0 To workingWidthCurve.NumberOfVertices - 1
+                                Dim vertexPoint = workingWidthCurve.GetPoint3dAt(i)
+                                Dim bulge = If(i = workingWidthCurve.NumberOfVertices - 1, 0, workingWidthCurve.GetBulgeAt(i))
                                 combinedPoly2.AddVertexAt(vertexIndex2, New Point2d(vertexPoint.X, vertexPoint.Y), bulge, 0, 0)
                                 vertexIndex2 += 1
                             Next
@@ -851,8 +849,8 @@ Public Class Module_DrarovioOutputModule
 
                         combinedPoly2.Layer = LayerAll_Output
                         combinedPoly2.ColorIndex = 256
-                        Dim btrYzIsANewHatch = CType(trl.GetObject(db.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord)
-                        btrYzIsANewHatch.AppendEntity(combinedPoly2)
+                        Dim btrWorkingHatch = CType(trl.GetObject(db.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord)
+                        btrWorkingHatch.AppendEntity(combinedPoly2)
                         trl.AddNewlyCreatedDBObject(combinedPoly2, True)
 
                         ' --- Step 2: Create the hatch ---
@@ -869,14 +867,14 @@ Public Class Module_DrarovioOutputModule
                         ' Set transparency from the Col_Trans percentage
                         Dim transparencyValue2 As Byte = CByte(Math.Floor((255 * (100 - Col_Trans)) / 100))
                         workingHatch.Transparency = New Transparency(transparencyValue2)
-                        btrYzIsANewHatch.AppendEntity(workingHatch)
+                        btrWorkingHatch.AppendEntity(workingHatch)
                         trl.AddNewlyCreatedDBObject(workingHatch, True)
 
                         'Add x_2no Record to object
                         Module_AddxRecords.AddX_2No_RecordToObject(workingHatch, "OutPut", "Working width hatch", NewObjectId, trl)
 
                         ' --- Step 2.5: Move the hatch to the bottom of the draw order ---
-                        Dim drawOrderTbl = CType(trl.GetObject(btrYzIsANewHatch.DrawOrderTableId, OpenMode.ForWrite), DrawOrderTable)
+                        Dim drawOrderTbl = CType(trl.GetObject(btrWorkingHatch.DrawOrderTableId, OpenMode.ForWrite), DrawOrderTable)
                         Dim idsToMove = New ObjectIdCollection()
                         idsToMove.Add(workingHatch.ObjectId)
                         drawOrderTbl.MoveToBottom(idsToMove)  ' Move it to the bottom
@@ -950,8 +948,7 @@ Public Class Module_DrarovioOutputModule
                 ' Get the target point at the specified distance
                 Dim targetPoint As Point3d = pline.GetPointAtDist(distance)
                 ' Compute the normal vector at the specified distance
-                Dim dervFrmDist = pline.GetFirstDerivative(targetPoint)
-                Dim tangentVector = dervFrmDist.GetNormal
+                Dim tangentVector = pline.GetFirstDerivative(targetPoint).GetNormal
                 ' Get the perpendicular offset vector (assuming outside offset = 90-degree CCW rotation)
                 Dim offsetVector As New Vector3d(-tangentVector.Y, tangentVector.X, 0)
                 'Label Angle
@@ -989,27 +986,27 @@ Public Class Module_DrarovioOutputModule
                 Module_AddxRecords.AddX_2No_RecordToObject(offsetLine, "OutPut", "Polyline", NewObjectId, trl)
 
                 ' Create text at the offset line endpoint with CHAINAGE DISTANCE
-                Dim Text001 As New DBText()
-                Text001.Position = textEndPoint
-                Text001.Height = TxtHeight
+                Dim chainageText As New DBText()
+                chainageText.Position = textEndPoint
+                chainageText.Height = TxtHeight
                 ' Shows the chainage to two decimals, so 12.3456 becomes "12.35", using the
                 ' current culture's decimal separator.
-                Text001.TextString = distance.ToString("F2")
-                Text001.Rotation = textAngle
-                Text001.HorizontalMode = TextHorizontalMode.TextLeft
-                Text001.VerticalMode = TextVerticalMode.TextVerticalMid
-                Text001.AlignmentPoint = textEndPoint
-                Text001.Layer = LayerAll_Output
-                Text001.ColorIndex = 256 ' Set to "bylayer" (ByLayer)
+                chainageText.TextString = distance.ToString("F2")
+                chainageText.Rotation = textAngle
+                chainageText.HorizontalMode = TextHorizontalMode.TextLeft
+                chainageText.VerticalMode = TextVerticalMode.TextVerticalMid
+                chainageText.AlignmentPoint = textEndPoint
+                chainageText.Layer = LayerAll_Output
+                chainageText.ColorIndex = 256 ' Set to "bylayer" (ByLayer)
                 ' Use the "simplex" text style if it exists
                 Dim textStyleTbl = CType(trl.GetObject(db.TextStyleTableId, OpenMode.ForRead), TextStyleTable)
                 If textStyleTbl.Has("simplex") Then
-                    Text001.TextStyleId = textStyleTbl("simplex")
+                    chainageText.TextStyleId = textStyleTbl("simplex")
                 End If
-                btr.AppendEntity(Text001)
-                trl.AddNewlyCreatedDBObject(Text001, True)
+                btr.AppendEntity(chainageText)
+                trl.AddNewlyCreatedDBObject(chainageText, True)
                 'Add x_2no Record to object
-                Module_AddxRecords.AddX_2No_RecordToObject(Text001, "OutPut", TagName_Text, NewObjectId, trl)
+                Module_AddxRecords.AddX_2No_RecordToObject(chainageText, "OutPut", TagName_Text, NewObjectId, trl)
 
                 ' Commit the transaction
                 trl.Commit()
@@ -1028,7 +1025,6 @@ Public Class Module_DrarovioOutputModule
     ''' </summary>
     Private Function GetWidthOutput_W(Type_W As String) As Double
         Dim Value As Double = 0.6
-        Dim DefaultValue As Double = 0.6
 
         If Type_W = "W1" Then
             Value = 0.6

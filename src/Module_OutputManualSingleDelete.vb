@@ -54,7 +54,7 @@ Public Module Module_OutputManualSingleDelete
                         ' Only text values (type code 1) are collected, and empty strings are
                         ' dropped so they don't shift positions. For data "A", "", "B" the list is
                         ' {"A", "B"} and the ID is "B".
-                        If tv.TypeCode = 1 Then
+                        If tv.TypeCode = DxfCode.Text Then
                             Dim strData As String = tv.Value.ToString()
                             If strData.Length > 0 Then values.Add(strData)
                         End If
@@ -91,7 +91,7 @@ Public Module Module_OutputManualSingleDelete
                             If dataBuffer IsNot Nothing Then
                                 Dim values As New List(Of String)
                                 For Each tv As TypedValue In dataBuffer
-                                    If tv.TypeCode = 1 Then
+                                    If tv.TypeCode = DxfCode.Text Then
                                         Dim strData As String = tv.Value.ToString()
                                         If strData.Length > 0 Then values.Add(strData)
                                     End If

@@ -83,7 +83,7 @@ Public Class Module_VergeWidthsToCsv
                                 ' with the same index overwrites an earlier one.
                                 If data.Count >= 2 Then
                                     If data(0) = "ChainageText" Then
-                                        Dim chainageValue As String = data(1).Trim()
+                                        Dim indexValue As String = data(1).Trim()
                                         ' The chainage comes from the visible text, not from the
                                         ' record.
                                         Dim plainTextValue As String = GetPlainText(ent)
@@ -91,8 +91,8 @@ Public Class Module_VergeWidthsToCsv
                                         ' Text that ends up empty is skipped, so its index gets no
                                         ' chainage.
                                         If Not String.IsNullOrEmpty(plainTextValue) Then
-                                            chainageGroups(chainageValue) = plainTextValue
-                                            ed.WriteMessage(vbLf & "Found chainage [" & chainageValue & "]: " & plainTextValue)
+                                            chainageGroups(indexValue) = plainTextValue
+                                            ed.WriteMessage(vbLf & "Found chainage [" & indexValue & "]: " & plainTextValue)
                                         End If
                                     End If
                                 End If

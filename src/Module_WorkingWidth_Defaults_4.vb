@@ -21,8 +21,7 @@ Public Module Module_WorkingWidth_Defaults_4
             If resultWWD4 = DialogResult.OK Then
 
                 ' 1.0 is passed to SafeParse as the fallback size.
-                Dim myPointSize As Double = SafeParse(formWWD4.Tb_PointSize.Text, 1.0R)
-                doc.Database.Pdsize = myPointSize
+                doc.Database.Pdsize = SafeParse(formWWD4.Tb_PointSize.Text, 1.0R)
                 ' Regenerate so points already drawn take the new PDSIZE; otherwise they keep
                 ' their old size until the next regen.
                 ed.Regen()

@@ -28,7 +28,7 @@ Public Class OutputManualSingle_Dialog
     Private Function GetSaveFilePath() As String
         ' The file name comes from the form's Name, so renaming the form starts a new save file,
         ' and older saved values are no longer read.
-        Dim saveFileName As String = Me.Name.ToString & ".xml"
+        Dim saveFileName As String = Me.Name & ".xml"
         Return System.IO.Path.Combine(Fold_DialogSaves_Loc, saveFileName)
     End Function
 

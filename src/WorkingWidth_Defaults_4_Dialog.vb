@@ -17,7 +17,7 @@ Public Class WorkingWidth_Defaults_4_Dialog
         ' The file name comes from the form's Name, so this dialog reads and writes
         ' "WorkingWidth_Defaults_4_Dialog.xml". Renaming the form would leave earlier saved
         ' settings behind and start again from defaults.
-        Dim fileName As String = Me.Name.ToString() & ".xml"
+        Dim fileName As String = Me.Name & ".xml"
         Return IO.Path.Combine(Fold_DialogSaves_Loc, fileName)
     End Function
 
