@@ -239,15 +239,11 @@ Public Module Module_AddOffsetLines
 
                 For i As Integer = 0 To vertexChainages.Count - 1
 
-                    Dim holdVertexPoint As Point3d = vertexChainages(i).Item1
-
-                    Dim holdVertexNumber As Integer = i + 1
-
-                    Dim hold As Point3d = holdVertexPoint
+                    Dim vertexPoint As Point3d = vertexChainages(i).Item1
 
                     ' This foot lies on the alignment and is the far end of the offset line drawn
                     ' below.
-                    Dim coordOnPoly As Point3d = alignmentPolyline.GetClosestPointTo(hold, False)
+                    Dim coordOnPoly As Point3d = alignmentPolyline.GetClosestPointTo(vertexPoint, False)
 
                     '---------------------------------------------------------------------------------------------------------------
                     ' IF THE POINT ON THE ALIGNMENT IS ALREADY IN THE LIST DO NOT PEFORM THE INTERSECT COMMAND
@@ -261,7 +257,7 @@ Public Module Module_AddOffsetLines
 
                         ' When this returns True, the vertex is counted but gets no line, no
                         ' points and no vertex number.
-                        If IntersectsSelfImproved(obsPoly, hold, coordOnPoly) Then
+                        If IntersectsSelfImproved(obsPoly, vertexPoint, coordOnPoly) Then
                             subCounter += 1
                         Else
 
@@ -269,7 +265,7 @@ Public Module Module_AddOffsetLines
                             Dim offsetLine As New Polyline
                             ' Only X and Y are kept, so the offset line lies on the polyline's
                             ' elevation rather than at the vertices' Z values.
-                            offsetLine.AddVertexAt(0, New Point2d(hold.X, hold.Y), 0, 0, 0)
+                            offsetLine.AddVertexAt(0, New Point2d(vertexPoint.X, vertexPoint.Y), 0, 0, 0)
                             offsetLine.AddVertexAt(1, New Point2d(coordOnPoly.X, coordOnPoly.Y), 0, 0, 0)
                             offsetLine.ColorIndex = 2 ' Color for offset line.
                             offsetLine.Layer = layerName
@@ -292,7 +288,7 @@ Public Module Module_AddOffsetLines
                             AddX_4No_RecordToObject(ptAlignment, "Hazards", "PointsAlignment", obstructionTypeStr, objectTypeStr, vertexNumber.ToString, tr)
 
                             ' Draw a point at the original vertex with color index 3.
-                            Dim ptOriginal As New DBPoint(hold)
+                            Dim ptOriginal As New DBPoint(vertexPoint)
                             ptOriginal.ColorIndex = 3 ' Color for original vertex.
                             btr.AppendEntity(ptOriginal)
                             tr.AddNewlyCreatedDBObject(ptOriginal, True)

@@ -78,11 +78,11 @@ Public Module Module_AddOffsetText
                 If xData.Count < 3 Then Continue For
 
                 ' The first value in xData is the type, the second is the data to carry over
-                Dim firstLine As String = xData(0).Value.ToString()
-                Dim secondLine As String = xData(1).Value.ToString()
+                Dim recordType As String = xData(0).Value.ToString()
+                Dim carriedData As String = xData(1).Value.ToString()
 
-                ' Check if the first line is "OffsetLines"
-                If firstLine <> "OffsetLines" Then Continue For
+                ' Check if the record type is "OffsetLines"
+                If recordType <> "OffsetLines" Then Continue For
 
                 'create new text object at mid point of the line, rotate by the angle
                 Dim pt0 As New Point3d(acPLine.GetPoint2dAt(0).X, acPLine.GetPoint2dAt(0).Y, 0)
@@ -147,7 +147,7 @@ Public Module Module_AddOffsetText
                 ' The label's record holds the type first and the carried data second, only two
                 ' values. A rerun therefore never treats labels as offset lines, but each run adds
                 ' a fresh label to every tagged line.
-                acXRecData.Data = New ResultBuffer(New TypedValue(1, "OffsetText"), New TypedValue(1, secondLine))
+                acXRecData.Data = New ResultBuffer(New TypedValue(DxfCode.Text, "OffsetText"), New TypedValue(DxfCode.Text, carriedData))
 
                 ' Add the new Xrecord to the dictionary under the name "Hazards"
                 acExtDict.SetAt("Hazards", acXRecData)

@@ -114,8 +114,8 @@ Public Module Module_AddWidthLines
             ' Step 4: Sort polylines by chainage
             Dim obstructionListFromTags As New List(Of Tuple(Of Polyline, Double, String, String))
 
-            Dim layernames As String = "WidthLines"
-            AddLay(layernames, 10)
+            Dim layerName As String = "WidthLines"
+            AddLay(layerName, 10)
 
             ' This must hold the same strings as allowedTypes, or obstructions that passed the
             ' first filter are dropped here.
@@ -169,7 +169,7 @@ Public Module Module_AddWidthLines
             obstructionListFromTags.Sort(Function(x, y) x.Item2.CompareTo(y.Item2))
 
             ' Step 5: Renumber obstruction polylines and create width lines
-            Dim renumberObstruction As Integer = 1
+            Dim obstructionCounter As Integer = 1
             Dim processed As Integer = 0
 
             For Each obsTuple In obstructionListFromTags
@@ -200,9 +200,9 @@ Public Module Module_AddWidthLines
                     Dim WidthPointDesc As String = ""
                     ' A marker point must lie within 0.001 units of the vertex. If several do, the
                     ' first in model-space order is used.
-                    Dim wppt = obstructionPts.FirstOrDefault(Function(p) p.Position.DistanceTo(pt1) < 0.001)
-                    If wppt IsNot Nothing AndAlso Not wppt.ExtensionDictionary.IsNull Then
-                        Dim dict = DirectCast(tr.GetObject(wppt.ExtensionDictionary, OpenMode.ForRead), DBDictionary)
+                    Dim obstructionPt = obstructionPts.FirstOrDefault(Function(p) p.Position.DistanceTo(pt1) < 0.001)
+                    If obstructionPt IsNot Nothing AndAlso Not obstructionPt.ExtensionDictionary.IsNull Then
+                        Dim dict = DirectCast(tr.GetObject(obstructionPt.ExtensionDictionary, OpenMode.ForRead), DBDictionary)
 
                         If dict.Contains("Hazards") Then
                             Dim xr = DirectCast(tr.GetObject(dict.GetAt("Hazards"), OpenMode.ForRead), Xrecord)
@@ -224,12 +224,8 @@ Public Module Module_AddWidthLines
                         Continue For
                     End If
 
-                    Dim closestTempPt = alignmentMain.GetClosestPointTo(pt1, False)
-                    Dim distancetoclosestTempPt = pt1.DistanceTo(closestTempPt)
-
-                    Dim pt2 As Point3d = closestTempPt
-                    Dim mainPolyline = alignmentMain
-                    If mainPolyline Is Nothing Then
+                    Dim pt2 As Point3d = alignmentMain.GetClosestPointTo(pt1, False)
+                    If alignmentMain Is Nothing Then
                         processed += 1
                         Continue For
                     End If
@@ -286,7 +282,7 @@ Public Module Module_AddWidthLines
                         widthline.AddVertexAt(1, New Point2d(pt1.X, pt1.Y), 0, 0, 0)
                         ' Assign color and layer
                         widthline.ColorIndex = 40
-                        widthline.Layer = layernames
+                        widthline.Layer = layerName
                         btr.AppendEntity(widthline)
                         tr.AddNewlyCreatedDBObject(widthline, True)
                         ' The projection point is recorded only when a line is drawn, so a skipped
@@ -305,7 +301,7 @@ Public Module Module_AddWidthLines
                     End If
                     processed += 1
                 Next
-                renumberObstruction += 1
+                obstructionCounter += 1
             Next
 
             ' The commit comes before AddWidthText, so the new width lines and points are stored
@@ -317,7 +313,7 @@ Public Module Module_AddWidthLines
 
             ' This counts every obstruction in the sorted list, whether or not any width line was
             ' drawn for it.
-            ed.WriteMessage(vbLf & $"Numbered {renumberObstruction - 1} obstruction objects by chainage order.")
+            ed.WriteMessage(vbLf & $"Numbered {obstructionCounter - 1} obstruction objects by chainage order.")
             ed.WriteMessage(vbLf & $"Processed {processed} vertices with sub-numbering and width lines.")
         End Using
     End Sub

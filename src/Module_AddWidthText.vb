@@ -141,10 +141,9 @@ Public Module Module_AddWidthText
                 Dim xRecN As New Xrecord
                 ' Tags the text for the plan sheet builder with the type "WidthText" and the
                 ' source line's code.
-                Dim dD As New ResultBuffer(
-                New TypedValue(1, "WidthText"),
-                New TypedValue(1, hazCode))
-                xRecN.Data = dD
+                xRecN.Data = New ResultBuffer(
+                New TypedValue(DxfCode.Text, "WidthText"),
+                New TypedValue(DxfCode.Text, hazCode))
                 dict2.SetAt("Hazards", xRecN)
                 tr.AddNewlyCreatedDBObject(xRecN, True)
 

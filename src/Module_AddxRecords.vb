@@ -28,7 +28,7 @@ Public Module Module_AddxRecords
         End If
 
         Dim xrec As New Xrecord()
-        xrec.Data = New ResultBuffer(values.Select(Function(v) New TypedValue(CInt(DxfCode.Text), v)).ToArray())
+        xrec.Data = New ResultBuffer(values.Select(Function(v) New TypedValue(DxfCode.Text, v)).ToArray())
         extDict.SetAt(key, xrec)
         tr.AddNewlyCreatedDBObject(xrec, True)
     End Sub

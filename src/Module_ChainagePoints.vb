@@ -238,9 +238,9 @@ Public Module Module_ChainagePoints
         End If
         Dim xRec = New Xrecord()
         xRec.Data = New ResultBuffer(
-           New TypedValue(CInt(DxfCode.Text), "ChainagePoints"),
-           New TypedValue(CInt(DxfCode.Text), pointData.FenceCategory),
-           New TypedValue(CInt(DxfCode.Text), pointCounter.ToString()))
+           New TypedValue(DxfCode.Text, "ChainagePoints"),
+           New TypedValue(DxfCode.Text, pointData.FenceCategory),
+           New TypedValue(DxfCode.Text, pointCounter.ToString()))
         ' SetAt makes the dictionary own the Xrecord, and AddNewlyCreatedDBObject adds it to the
         ' transaction. Both are needed for it to persist on commit.
         dict.SetAt("Hazards", xRec)
@@ -270,8 +270,7 @@ Public Module Module_ChainagePoints
                 Dim xRec As Xrecord = tr.GetObject(dict.GetAt("Alignment"), OpenMode.ForRead)
                 Dim data As List(Of TypedValue) = xRec.Data.Cast(Of TypedValue)().ToList()
                 If data.Count > 0 Then
-                    Dim checkVal As String = data(0).Value.ToString()
-                    If checkVal = "AlignmentMain" Then
+                    If data(0).Value.ToString() = "AlignmentMain" Then
                         resultList.Add(pl)
                     End If
                 End If

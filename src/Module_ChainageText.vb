@@ -82,8 +82,8 @@ Public Module Module_ChainageText
             ' For each obstruction vertex (filtered by category), find the closest AlignmentMain point
             ' and record the chainage value (using the alignment's own parameter/distance conversion).
             Dim allPotentialPoints As New List(Of PotentialTextInfo)
-            Dim strlChainageText As String = "Chainage - Obstructions"
-            Call Module_Functions_Layers.AddLay(strlChainageText, 4)
+            Dim chainageTextLayer As String = "Chainage - Obstructions"
+            Call Module_Functions_Layers.AddLay(chainageTextLayer, 4)
             Module_ddTextStyle.Sub_AddTextStyle_Simplex()
             Dim acCurDb As Database = HostApplicationServices.WorkingDatabase
 
@@ -199,7 +199,7 @@ Public Module Module_ChainageText
                     ' Height is in drawing units.
                     dbText.Height = 0.4
                     dbText.Rotation = candidate.angle
-                    dbText.Layer = strlChainageText
+                    dbText.Layer = chainageTextLayer
                     dbText.ColorIndex = 4 ' Cyan
                     ' Middle-left is not the default justification, so AlignmentPoint sets the
                     ' placement; both points get the same value.
@@ -226,8 +226,7 @@ Public Module Module_ChainageText
                     ' A freshly created text has no "Hazards" entry, so this branch runs only if
                     ' one is already there.
                     If extElemDict.Contains("Hazards") Then
-                        Dim oldKey As ObjectId = extElemDict.GetAt("Hazards")
-                        Dim oldHazard As DBObject = tr.GetObject(oldKey, OpenMode.ForWrite)
+                        Dim oldHazard As DBObject = tr.GetObject(extElemDict.GetAt("Hazards"), OpenMode.ForWrite)
                         oldHazard.Erase() ' Remove the old xrecord.
                     End If
 
@@ -235,9 +234,9 @@ Public Module Module_ChainageText
                     ' Record layout: [0] "ChainageText", [1] obstruction category, [2] label index
                     ' as a string.
                     xrec.Data = New ResultBuffer(
-                        New TypedValue(CInt(DxfCode.Text), "ChainageText"),
-                        New TypedValue(CInt(DxfCode.Text), candidate.fenceCategory),
-                        New TypedValue(CInt(DxfCode.Text), textIndex.ToString())  ' New child text index
+                        New TypedValue(DxfCode.Text, "ChainageText"),
+                        New TypedValue(DxfCode.Text, candidate.fenceCategory),
+                        New TypedValue(DxfCode.Text, textIndex.ToString())  ' New child text index
                     )
                     extElemDict.SetAt("Hazards", xrec)
                     tr.AddNewlyCreatedDBObject(xrec, True)
@@ -313,9 +312,9 @@ Public Module Module_ChainageText
             ' Skip segment if it shares the start point.
             If pt1.DistanceTo(startPt) < 0.001 OrElse pt2.DistanceTo(startPt) < 0.001 Then Continue For
             Dim seg As New LineSegment3d(pt1, pt2)
-            Dim ints As Point3d() = candidateLine.IntersectWith(seg)
-            If ints IsNot Nothing AndAlso ints.Length > 0 Then
-                For Each ipt As Point3d In ints
+            Dim intersections As Point3d() = candidateLine.IntersectWith(seg)
+            If intersections IsNot Nothing AndAlso intersections.Length > 0 Then
+                For Each ipt As Point3d In intersections
                     ' Contact within 0.001 of either end does not count; only a crossing strictly
                     ' between them does.
                     If ipt.DistanceTo(startPt) > 0.001 AndAlso ipt.DistanceTo(endPt) > 0.001 Then

@@ -18,7 +18,7 @@ Public Class Tag_Options_Dialog
         ' The file name comes from the form's Name, giving "Tag_Options_Dialog.xml". Renaming the
         ' form in the designer points the dialog at a new file and drops the earlier saved
         ' choices.
-        Dim fileName As String = Me.Name.ToString & ".xml"
+        Dim fileName As String = Me.Name & ".xml"
         Return Path.Combine(Fold_DialogSaves_Loc, fileName)
     End Function
     ' Used in "Tag_Options_Load"
