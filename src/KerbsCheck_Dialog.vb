@@ -85,7 +85,7 @@ Public Class KerbsCheck_Dialog
                                 For Each rb As TypedValue In xRec.Data
                                     ' Type code 1 is the text group code. Values of any other type
                                     ' are skipped even when they hold the same characters.
-                                    If rb.TypeCode = 1 Then
+                                    If rb.TypeCode = DxfCode.Text Then
                                         Dim value As String = rb.Value.ToString()
                                         If value = tagName Then
                                             alignmentCount += 1
@@ -105,7 +105,7 @@ Public Class KerbsCheck_Dialog
                 acTransMain.Commit()
             Catch ex As System.Exception
                 ' Handle any exceptions that occur during the transaction
-                alignmentCount = False
+                alignmentCount = 0
             End Try
         End Using
 
@@ -146,7 +146,7 @@ Public Class KerbsCheck_Dialog
 
                                 ' Iterate through the XRecord data to find if the tag name is present
                                 For Each rb As TypedValue In xRec.Data
-                                    If rb.TypeCode = 1 Then
+                                    If rb.TypeCode = DxfCode.Text Then
                                         Dim value As String = rb.Value.ToString()
                                         If value = tagName Then
                                             alignmentsFound = True

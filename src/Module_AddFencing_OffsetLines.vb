@@ -28,7 +28,7 @@ Public Module Module_AddFencing_OffsetLines
 
         ' Disposing this transaction without a commit aborts it. Every early Exit Sub below
         ' therefore leaves the drawing unchanged.
-        Using Tr1 As Transaction = acCurDb.TransactionManager.StartTransaction
+        Using tr As Transaction = acCurDb.TransactionManager.StartTransaction
 
             ' ************************************************************************
 
@@ -36,10 +36,10 @@ Public Module Module_AddFencing_OffsetLines
 
 
             ' Get the model space block table record
-            Dim blockTable As BlockTableRecord = Tr1.GetObject(SymbolUtilityServices.GetBlockModelSpaceId(acCurDb), OpenMode.ForWrite)
+            Dim modelSpace As BlockTableRecord = tr.GetObject(SymbolUtilityServices.GetBlockModelSpaceId(acCurDb), OpenMode.ForWrite)
 
             ' Retrieve alignment polylines marked with Alignment - AlignmentMain
-            Dim alignmentPolylines As List(Of Polyline) = GetAlignmentPolylines(Tr1, blockTable)
+            Dim alignmentPolylines As List(Of Polyline) = GetAlignmentPolylines(tr, modelSpace)
 
             ' When several polylines are tagged AlignmentMain, only the first one found in model
             ' space order is used. The rest are ignored.
@@ -56,8 +56,8 @@ Public Module Module_AddFencing_OffsetLines
 
             ' Get all polylines in the drawing
             Dim allPolylines As New List(Of Polyline)()
-            For Each entId As ObjectId In blockTable
-                Dim ent As Entity = TryCast(Tr1.GetObject(entId, OpenMode.ForRead), Entity)
+            For Each entId As ObjectId In modelSpace
+                Dim ent As Entity = TryCast(tr.GetObject(entId, OpenMode.ForRead), Entity)
                 If ent IsNot Nothing AndAlso TypeOf ent Is Polyline Then
                     allPolylines.Add(TryCast(ent, Polyline))
                 End If
@@ -67,9 +67,9 @@ Public Module Module_AddFencing_OffsetLines
             Dim filteredPolylines As New List(Of Polyline)()
             For Each poly As Polyline In allPolylines
                 If poly.ExtensionDictionary.IsNull = False Then
-                    Dim extDict As DBDictionary = Tr1.GetObject(poly.ExtensionDictionary, OpenMode.ForRead)
+                    Dim extDict As DBDictionary = tr.GetObject(poly.ExtensionDictionary, OpenMode.ForRead)
                     If extDict.Contains("Hazard") Then
-                        Dim xRec As Xrecord = Tr1.GetObject(extDict.GetAt("Hazard"), OpenMode.ForRead)
+                        Dim xRec As Xrecord = tr.GetObject(extDict.GetAt("Hazard"), OpenMode.ForRead)
                         Dim dataValues As List(Of TypedValue) = xRec.Data.Cast(Of TypedValue)().ToList()
                         ' The hazard type is the second value of the Hazard xrecord, matched
                         ' exactly and case-sensitively. Records with fewer than two values are
@@ -109,25 +109,25 @@ Public Module Module_AddFencing_OffsetLines
 
             ' Process each filtered polyline with validated layer name
             For Each poly As Polyline In filteredPolylines
-                Dim hazardOpeningDrive As String = ""
+                Dim hazardCategory As String = ""
                 Dim hazardDescription As String = ""
 
                 If poly.ExtensionDictionary.IsNull = False Then
-                    Dim extDict As DBDictionary = Tr1.GetObject(poly.ExtensionDictionary, OpenMode.ForRead)
+                    Dim extDict As DBDictionary = tr.GetObject(poly.ExtensionDictionary, OpenMode.ForRead)
 
                     If extDict.Contains("Hazard") Then
 
                         Dim xRecID As ObjectId = extDict.GetAt("Hazard")
 
                         ' Check if the polyline object has an Hazard xRecord attached
-                        Dim checkxRec As Xrecord = Tr1.GetObject(xRecID, OpenMode.ForRead)
+                        Dim checkxRec As Xrecord = tr.GetObject(xRecID, OpenMode.ForRead)
 
                         ' Extract values from the xRecord
                         Dim dataValues As List(Of TypedValue) = checkxRec.Data.Cast(Of TypedValue)().ToList()
                         ' A hazard type must appear in both hazardTypesFilter and
                         ' filteredLayerNames. A type added to only one of them is dropped.
                         If dataValues.Count > 1 Then
-                            hazardOpeningDrive = dataValues(1).Value.ToString()
+                            hazardCategory = dataValues(1).Value.ToString()
                         End If
                         If dataValues.Count > 2 Then
                             hazardDescription = dataValues(2).Value.ToString()
@@ -141,7 +141,7 @@ Public Module Module_AddFencing_OffsetLines
                 End If
 
                 ' Check if the layer name is in the list of valid layer names
-                If Not filteredLayerNames.Contains(hazardOpeningDrive) Then
+                If Not filteredLayerNames.Contains(hazardCategory) Then
 
                 Else
                     ' minimumDistance becomes the lowest chainage of any vertex along the
@@ -164,7 +164,7 @@ Public Module Module_AddFencing_OffsetLines
                             minimumDistance = distance
                         End If
                     Next
-                    filteredPolylinesInfo.Add(New Tuple(Of Polyline, Double, String, String)(poly, minimumDistance, hazardOpeningDrive, hazardDescription))
+                    filteredPolylinesInfo.Add(New Tuple(Of Polyline, Double, String, String)(poly, minimumDistance, hazardCategory, hazardDescription))
                 End If
             Next
 
@@ -192,7 +192,7 @@ Public Module Module_AddFencing_OffsetLines
 
                 Dim Hazard As Polyline = entry.Item1
                 Dim distFromAlign As Double = entry.Item2
-                Dim hazardOpeningDrive As String = entry.Item3
+                Dim hazardCategory As String = entry.Item3
                 Dim hazardDescription As String = entry.Item4
 
                 ' 1. Calculate the average of the points in the Hazard
@@ -207,8 +207,8 @@ Public Module Module_AddFencing_OffsetLines
                 Dim pointsAndDistances As New List(Of Tuple(Of Point3d, Double, Integer))() ' Added a new value for the vertex index
                 For i As Integer = 0 To Hazard.NumberOfVertices - 1
                     Dim vertex As Point3d = Hazard.GetPoint3dAt(i)
-                    Dim closestPoint2 As Point3d = mainAlignment.GetClosestPointTo(vertex, False)
-                    Dim distance As Double = mainAlignment.GetDistAtPoint(closestPoint2)
+                    Dim closestPoint As Point3d = mainAlignment.GetClosestPointTo(vertex, False)
+                    Dim distance As Double = mainAlignment.GetDistAtPoint(closestPoint)
 
                     pointsAndDistances.Add(New Tuple(Of Point3d, Double, Integer)(vertex, distance, i)) ' Add the vertex index as the third value in the tuple
                 Next
@@ -253,29 +253,29 @@ Public Module Module_AddFencing_OffsetLines
                     lineA.ColorIndex = 2
                     lineA.Layer = InputLayerName
 
-                    ' Add lineA to the block table
-                    blockTable.AppendEntity(lineA)
+                    ' Add lineA to model space
+                    modelSpace.AppendEntity(lineA)
                     ' The entity is appended and registered with the transaction before it is
                     ' tagged, so it is database-resident when AddX_4No_RecordToObject receives it.
-                    Tr1.AddNewlyCreatedDBObject(lineA, True)
+                    tr.AddNewlyCreatedDBObject(lineA, True)
 
                     ' Add Hazard xRecord information to the obstructions
-                    Call AddX_4No_RecordToObject(lineA, "Hazard", "OffsetLines", hazardOpeningDrive, hazardDescription, pointCounter.ToString, Tr1)
+                    Call AddX_4No_RecordToObject(lineA, "Hazard", "OffsetLines", hazardCategory, hazardDescription, pointCounter.ToString, tr)
 
                     ' Add Id of object together with information
                     Dim closestAlignmentPointDBPoint As DBPoint = New DBPoint(closestAlignmentPoint)
                     closestAlignmentPointDBPoint.ColorIndex = 6
-                    blockTable.AppendEntity(closestAlignmentPointDBPoint)
-                    Tr1.AddNewlyCreatedDBObject(closestAlignmentPointDBPoint, True)
+                    modelSpace.AppendEntity(closestAlignmentPointDBPoint)
+                    tr.AddNewlyCreatedDBObject(closestAlignmentPointDBPoint, True)
                     ' The three records differ only in their role value. A line and its two end
                     ' points are linked by the shared pointCounter value.
-                    Call AddX_4No_RecordToObject(closestAlignmentPointDBPoint, "Hazard", "PointsAlignment", hazardOpeningDrive, hazardDescription, pointCounter.ToString, Tr1)
+                    Call AddX_4No_RecordToObject(closestAlignmentPointDBPoint, "Hazard", "PointsAlignment", hazardCategory, hazardDescription, pointCounter.ToString, tr)
 
                     Dim offsetPointDBPoint As DBPoint = New DBPoint(offsetPoint)
                     offsetPointDBPoint.ColorIndex = 3
-                    blockTable.AppendEntity(offsetPointDBPoint)
-                    Tr1.AddNewlyCreatedDBObject(offsetPointDBPoint, True)
-                    Call AddX_4No_RecordToObject(offsetPointDBPoint, "Hazard", "PointsObstructions", hazardOpeningDrive, hazardDescription, pointCounter.ToString, Tr1)
+                    modelSpace.AppendEntity(offsetPointDBPoint)
+                    tr.AddNewlyCreatedDBObject(offsetPointDBPoint, True)
+                    Call AddX_4No_RecordToObject(offsetPointDBPoint, "Hazard", "PointsObstructions", hazardCategory, hazardDescription, pointCounter.ToString, tr)
 
                     ' Add the current point to the list of offset points
                     offsetPoints.Add(closestAlignmentPoint)
@@ -293,7 +293,7 @@ Public Module Module_AddFencing_OffsetLines
 
             ' This is the only commit. All lines, points and records from every hazard are written
             ' together, or none are.
-            Tr1.Commit()
+            tr.Commit()
         End Using
 
     End Sub

@@ -61,14 +61,14 @@ Public Module Module_AddFencing_OffsetText
                         Continue For
                     End If
 
-                    Dim hazardString As String = data(0).Value.ToString()
-                    Dim hazardValue As String = data(1).Value.ToString()
+                    Dim hazardTag As String = data(0).Value.ToString()
+                    Dim hazardCategory As String = data(1).Value.ToString()
 
-                    If hazardString <> "OffsetLines" Then
+                    If hazardTag <> "OffsetLines" Then
                         Continue For
                     End If
                     ' Only process if it's one of our desired hazard types
-                    If hazardValue <> "300 Fencing" Then
+                    If hazardCategory <> "300 Fencing" Then
                         Continue For  ' Skip if not one of our target types
                     End If
 
@@ -127,7 +127,7 @@ Public Module Module_AddFencing_OffsetText
                     Dim xrecText As New Xrecord()
                     ' Values are the tag "OffsetText" and the category copied from the line's
                     ' xrecord.
-                    xrecText.Data = New ResultBuffer(New TypedValue(1, "OffsetText"), New TypedValue(1, hazardValue))
+                    xrecText.Data = New ResultBuffer(New TypedValue(DxfCode.Text, "OffsetText"), New TypedValue(DxfCode.Text, hazardCategory))
                     extDictText.SetAt("Hazard", xrecText)
                     tr.AddNewlyCreatedDBObject(xrecText, True)
                 End If

@@ -56,8 +56,8 @@ Public Module Module_AddTrafficSign_OffsetLine
                     Return
                 End If
 
-                Dim strHazFileCode As String = "OffsetLines"
-                Module_Functions_Layers.AddLay(strHazFileCode,2)
+                Dim layerName As String = "OffsetLines"
+                Module_Functions_Layers.AddLay(layerName,2)
 
                 ' Collect points and project onto alignment
                 Dim pts As New List(Of Tuple(Of DBPoint, Double, String))
@@ -102,23 +102,23 @@ Public Module Module_AddTrafficSign_OffsetLine
                 Dim newPointIndex As Integer = 1
                 Dim addedPoints As New List(Of Point3d)
 
-                For Each pt In pts
-                    Dim dbPoint = pt.Item1
-                    Dim originalChainage = pt.Item2
-                    Dim hazardType = pt.Item3
+                For Each entry In pts
+                    Dim dbPoint = entry.Item1
+                    Dim originalChainage = entry.Item2
+                    Dim hazardType = entry.Item3
                     Dim pointPos = dbPoint.Position
-                    Dim closest_PointTo As Point3d = alignment.GetClosestPointTo(pointPos, False)
+                    Dim closestPt As Point3d = alignment.GetClosestPointTo(pointPos, False)
 
                     ' Points are in chainage order, so if two signs project within 0.01 of the
                     ' same alignment point, only the first is drawn. Skipped signs use no index
                     ' number, so numbering stays continuous.
-                    If addedPoints.Any(Function(p) p.DistanceTo(closest_PointTo) < 0.01) Then Continue For
+                    If addedPoints.Any(Function(p) p.DistanceTo(closestPt) < 0.01) Then Continue For
 
                     Dim HazardLine = New Polyline()
                     HazardLine.AddVertexAt(0, New Point2d(pointPos.X, pointPos.Y), 0, 0, 0)
-                    HazardLine.AddVertexAt(1, New Point2d(closest_PointTo.X, closest_PointTo.Y), 0, 0, 0)
+                    HazardLine.AddVertexAt(1, New Point2d(closestPt.X, closestPt.Y), 0, 0, 0)
                     HazardLine.ColorIndex = 2
-                    HazardLine.Layer = strHazFileCode
+                    HazardLine.Layer = layerName
                     btr.AppendEntity(HazardLine)
                     tr.AddNewlyCreatedDBObject(HazardLine, True)
                     ' The OffsetText command finds lines by the "OffsetLines" and category values.
@@ -126,7 +126,7 @@ Public Module Module_AddTrafficSign_OffsetLine
                     ' together.
                     Module_AddxRecords.AddX_4No_RecordToObject(HazardLine, "Hazard", "OffsetLines", "1200 Traffic Signs Or Signals", hazardType, newPointIndex.ToString, tr)
 
-                    Dim newPointClosest As New DBPoint(closest_PointTo)
+                    Dim newPointClosest As New DBPoint(closestPt)
                     newPointClosest.ColorIndex = 6
                     btr.AppendEntity(newPointClosest)
                     tr.AddNewlyCreatedDBObject(newPointClosest, True)
@@ -141,7 +141,7 @@ Public Module Module_AddTrafficSign_OffsetLine
                     tr.AddNewlyCreatedDBObject(newPoint, True)
                     Module_AddxRecords.AddX_4No_RecordToObject(newPoint, "Hazard", "PointsSigns", "1200 Traffic Signs Or Signals", hazardType, newPointIndex.ToString, tr)
 
-                    addedPoints.Add(closest_PointTo)
+                    addedPoints.Add(closestPt)
                     newPointIndex += 1
                 Next
 

@@ -16,8 +16,8 @@ Public Module Module_AddTrafficSign_OffsetText
         If Module_LicenceCheckBool.LicenceSpring_CheckSecurity = False Then
             ed.WriteMessage(vbCrLf & "Licence Spring Security Failed!")
         Else
-            Dim strHazFileCode As String = "Traffic Signs - Offset Text"
-            Module_Functions_Layers.AddLay(strHazFileCode, 2)
+            Dim layerName As String = "Traffic Signs - Offset Text"
+            Module_Functions_Layers.AddLay(layerName, 2)
             Module_ddTextStyle.Sub_AddTextStyle_Simplex()
             Using tr As Transaction = db.TransactionManager.StartTransaction()
                 Dim btr As BlockTableRecord = CType(tr.GetObject(
@@ -82,7 +82,7 @@ Public Module Module_AddTrafficSign_OffsetText
                     ' The text is not left-aligned, so the alignment point is its anchor. Setting
                     ' it to the midpoint centres the text on the line.
                     txt.AlignmentPoint = ptMid
-                    txt.Layer = strHazFileCode
+                    txt.Layer = layerName
 
                     ' Set TextStyle to simplex
                     Dim tst As TextStyleTable = CType(tr.GetObject(db.TextStyleTableId, OpenMode.ForRead), TextStyleTable)
@@ -112,8 +112,8 @@ Public Module Module_AddTrafficSign_OffsetText
                     ' labels the same way.
                     Dim xrecText As New Xrecord()
                     xrecText.Data = New ResultBuffer(
-                    New TypedValue(1, "OffsetText"),
-                    New TypedValue(1, hazTypeVal))
+                    New TypedValue(DxfCode.Text, "OffsetText"),
+                    New TypedValue(DxfCode.Text, hazTypeVal))
                     textXDict.SetAt("Hazard", xrecText)
                     tr.AddNewlyCreatedDBObject(xrecText, True)
 

@@ -123,14 +123,14 @@ Public Module Module_ChainagePoints_Fencing
                         Continue For
                     End If
 
-                    Dim hazardString As String = data(0).Value.ToString()
-                    Dim hazardValue As String = data(1).Value.ToString()
+                    Dim hazardTag As String = data(0).Value.ToString()
+                    Dim hazardCategory As String = data(1).Value.ToString()
 
                     ' Both strings must match exactly, including case and spacing.
-                    If hazardString = "PointsAlignment" AndAlso hazardValue = "300 Fencing" Then
+                    If hazardTag = "PointsAlignment" AndAlso hazardCategory = "300 Fencing" Then
                         Dim ptInfo As New DBPointInfo()
                         ptInfo.Point = point
-                        ptInfo.FenceCategory = hazardValue
+                        ptInfo.FenceCategory = hazardCategory
                         ' The third and fourth xrecord values are optional and default to empty
                         ' strings.
                         ptInfo.FenceType = If(data.Count > 2, data(2).Value.ToString(), "")
@@ -257,19 +257,19 @@ Public Module Module_ChainagePoints_Fencing
         End If
 
         ' Create new HAZARD XRECORD
-        Dim xrec2 As New Xrecord()
+        Dim xrec As New Xrecord()
         ' Values are tag, category, type, counter. GetChainagePoints reads index 0 as the tag and
         ' index 1 as the category, so those two positions must not move.
-        xrec2.Data = New ResultBuffer(
-            New TypedValue(1, "ChainagePoints"),
-            New TypedValue(1, pointData.FenceCategory),
-            New TypedValue(1, pointData.FenceType),
-            New TypedValue(1, pointCounter.ToString())  ' Sequential counter value
+        xrec.Data = New ResultBuffer(
+            New TypedValue(DxfCode.Text, "ChainagePoints"),
+            New TypedValue(DxfCode.Text, pointData.FenceCategory),
+            New TypedValue(DxfCode.Text, pointData.FenceType),
+            New TypedValue(DxfCode.Text, pointCounter.ToString())  ' Sequential counter value
         )
 
-        extDict.SetAt("Hazard", xrec2)
+        extDict.SetAt("Hazard", xrec)
         ' The xrecord is registered with the transaction after SetAt has given it an owner.
-        tr.AddNewlyCreatedDBObject(xrec2, True)
+        tr.AddNewlyCreatedDBObject(xrec, True)
     End Sub
 
     ' Function to get all polylines marked as AlignmentMain

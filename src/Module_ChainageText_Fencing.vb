@@ -164,9 +164,9 @@ Partial Public Module Module_ChainageText_Fencing
             ' Here the fence type comes before the category, the reverse of the order in the
             ' chainage point xrecord.
             xrec.Data = New ResultBuffer(
-            New TypedValue(1, "ChainageText"),
-            New TypedValue(1, chainageInfo.FenceType),
-            New TypedValue(1, chainageInfo.FenceCategory)
+            New TypedValue(DxfCode.Text, "ChainageText"),
+            New TypedValue(DxfCode.Text, chainageInfo.FenceType),
+            New TypedValue(DxfCode.Text, chainageInfo.FenceCategory)
         )
             extDict.SetAt("Hazard", xrec)
             tr.AddNewlyCreatedDBObject(xrec, True)

@@ -170,7 +170,7 @@ Public Module Module_ChainageText_Signs
                         For Each rb As TypedValue In xrec.Data
                             ' Only DXF text entries are compared; other type codes in the record
                             ' are ignored.
-                            If rb.TypeCode = CInt(DxfCode.Text) AndAlso
+                            If rb.TypeCode = DxfCode.Text AndAlso
                                rb.Value.ToString() = value Then
                                 Return pl
                             End If
@@ -228,7 +228,7 @@ Public Module Module_ChainageText_Signs
         Dim ed As Editor = doc.Editor
 
         Dim objIdCount As Integer = 0
-        Dim XRCOunt As Integer = 0
+        Dim XRCount As Integer = 0
 
 
         ' Iterate through model space to find lines
@@ -240,7 +240,7 @@ Public Module Module_ChainageText_Signs
                 Dim xrData As XRecordData = GetXRecordData(pl, tr, "Hazard", "OffsetLines")
 
                 If xrData IsNot Nothing Then
-                    XRCOunt += 1
+                    XRCount += 1
                     ' Calculate rotation: angle of the first segment
                     Dim startPt As Point3d = pl.GetPoint3dAt(0)
                     Dim secondPt As Point3d = pl.GetPoint3dAt(1)
@@ -277,7 +277,7 @@ Public Module Module_ChainageText_Signs
         ' Extract string values from XRecord
         Dim values As New List(Of String)()
         For Each rb As TypedValue In xrec.Data
-            If rb.TypeCode = CInt(DxfCode.Text) Then
+            If rb.TypeCode = DxfCode.Text Then
                 values.Add(rb.Value.ToString())
             End If
         Next

@@ -107,12 +107,12 @@ Public Module Module_ChainageVergeWidths
                                 Dim tangent As Vector3d = alignmentPolyline.GetFirstDerivative(parameter)
 
                                 ' Calculate the angle between the tangent and the positive x-axis
-                                Dim angle As New Vector2d(tangent.X, tangent.Y)
+                                Dim direction As New Vector2d(tangent.X, tangent.Y)
 
                                 ' Vector2d.Angle runs anticlockwise from +X, from 0 to 2π. Taking
                                 ' 90 off turns the text square to the alignment, so an eastward
                                 ' tangent gives −90°.
-                                chainageText.Rotation = angle.Angle - ToRad(90)
+                                chainageText.Rotation = direction.Angle - ToRad(90)
 
                                 ' Set the TextStyleId to use the "simplex" text style
                                 Dim textStyleTable As TextStyleTable = tr.GetObject(db.TextStyleTableId, OpenMode.ForRead)
@@ -133,14 +133,14 @@ Public Module Module_ChainageVergeWidths
                                 Dim dict2 As DBDictionary = DirectCast(tr.GetObject(chainageText.ExtensionDictionary, OpenMode.ForWrite), DBDictionary)
 
                                 If dict2.Contains("VergeWidths") Then
-                                    Dim obj101 As DBObject = dict2.GetAt("VergeWidths").GetObject(OpenMode.ForWrite)
-                                    obj101.Erase()
+                                    Dim oldRecord As DBObject = dict2.GetAt("VergeWidths").GetObject(OpenMode.ForWrite)
+                                    oldRecord.Erase()
                                 End If
 
                                 Dim xRecN As Xrecord = New Xrecord()
                                 xRecN.Data = New ResultBuffer(
-                                    New TypedValue(1, "ChainageText"),
-                                    New TypedValue(1, ID.ToString()))
+                                    New TypedValue(DxfCode.Text, "ChainageText"),
+                                    New TypedValue(DxfCode.Text, ID.ToString()))
                                 dict2.SetAt("VergeWidths", xRecN)
                                 tr.AddNewlyCreatedDBObject(xRecN, True)
 

@@ -20,10 +20,10 @@ Public Module Module_KerbsCheck
             Exit Sub
         End If
 
-        Dim KerbsCheck_dialog As New KerbsCheck_Dialog
+        Dim kerbsDialog As New KerbsCheck_Dialog
         ' The dialog is modal, and its counts are taken when it loads.
-        Dim result = KerbsCheck_dialog.ShowDialog
-        KerbsCheck_dialog.Dispose()
+        Dim result = kerbsDialog.ShowDialog
+        kerbsDialog.Dispose()
         If result = DialogResult.OK Then
             Exit Sub
         End If

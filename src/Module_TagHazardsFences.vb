@@ -25,10 +25,10 @@ Public Module Module_TagHazardsFences
         '***************************************************
 
         Dim HazardFenceDialog As New HazardsFences_Dialog
-        Dim DiagResult2 As DialogResult = HazardFenceDialog.ShowDialog()
+        Dim DiagResult As DialogResult = HazardFenceDialog.ShowDialog()
 
         ' On cancel nothing happens, and the layer is not created.
-        If DiagResult2 = System.Windows.Forms.DialogResult.OK Then
+        If DiagResult = System.Windows.Forms.DialogResult.OK Then
 
             Dim Lay As String = "Hazards - Fences"
             AddLay(Lay, 40)

@@ -65,7 +65,7 @@ Public Class Module_TagKerb_Kerb100m
             Dim xrec As New Xrecord()
             ' Group code 1 holds text. The stored value is the layer name, and SetAt replaces any
             ' existing Kerb entry.
-            xrec.Data = New ResultBuffer(New TypedValue(1, layerName))
+            xrec.Data = New ResultBuffer(New TypedValue(DxfCode.Text, layerName))
             xDictObj.SetAt("Kerb", xrec)
             tr.AddNewlyCreatedDBObject(xrec, True)
 
