@@ -16,8 +16,8 @@ Public Module Module_04_PaperOrModel
         Dim UCS As Matrix3d = Ed.CurrentUserCoordinateSystem
         ' Start a transaction
         Using acTrans As Transaction = acCurDb.TransactionManager.StartTransaction()
-            Dim acBlkTbl As BlockTableRecord
-            acBlkTbl = acTrans.GetObject(acCurDb.CurrentSpaceId, OpenMode.ForWrite)
+            Dim acBlkTblRec As BlockTableRecord
+            acBlkTblRec = acTrans.GetObject(acCurDb.CurrentSpaceId, OpenMode.ForWrite)
 
             InModelSpaceIsTrue()
 

@@ -71,8 +71,8 @@ Public Module Module_ChainageEarthworks
             ' Find all DBPoints with matching xRecords and project them onto the alignment
             Dim sequence As Integer = 1
 
-            For Each ent1 As ObjectId In btr
-                Dim ent2 As Entity = tr.GetObject(ent1, OpenMode.ForRead)
+            For Each id As ObjectId In btr
+                Dim ent2 As Entity = tr.GetObject(id, OpenMode.ForRead)
 
                 If TypeOf ent2 Is DBPoint Then
                     Dim dbPoint As DBPoint = CType(ent2, DBPoint)
@@ -163,8 +163,8 @@ Public Module Module_ChainageEarthworks
                                 ' Both values are type code 1 (text): the identifier first, then
                                 ' the sequence.
                                 rec.Data = New ResultBuffer(
-                                New TypedValue(1, "ChainageText"),  ' Identifier
-                                New TypedValue(1, seqStr)    ' Sequence number from Xrecord
+                                New TypedValue(DxfCode.Text, "ChainageText"),  ' Identifier
+                                New TypedValue(DxfCode.Text, seqStr)    ' Sequence number from Xrecord
                             )
 
                                 ' Add Xrecord to dictionary and transaction

@@ -56,7 +56,7 @@ Public Module Module_CheckStartAndEnd
 
                 ' This is compared with |cos| between the offset and the tangent, not with a
                 ' distance. 0.01 allows about 0.57 degrees off square (acos 0.01 ≈ 89.43°).
-                Dim tolDistance As Double = 0.01
+                Dim tolAbsDot As Double = 0.01
                 ' A polyline with no vertices makes GetPoint2dAt throw, and the catch below
                 ' reports it.
                 Dim topNum As Integer = polySlopeTop.NumberOfVertices
@@ -106,10 +106,10 @@ Public Module Module_CheckStartAndEnd
                 Dim backEndBelowSegLen As Boolean = (backEndVec.Length <= minDistSegment)
 
                 ed.WriteMessage(vbCrLf & "=== CheckStartAndEnd Results ===")
-                ed.WriteMessage(vbCrLf & $"SlopeTop  START: {If(absDotTopStart <= tolDistance OrElse topStartBelowSegLen, "PASS", "FAIL")}")
-                ed.WriteMessage(vbCrLf & $"SlopeTop  END:   {If(absDotTopEnd <= tolDistance OrElse topEndBelowSegLen, "PASS", "FAIL")}")
-                ed.WriteMessage(vbCrLf & $"SlopeBack START: {If(absDotBackStart <= tolDistance OrElse backStartBelowSegLen, "PASS", "FAIL")}")
-                ed.WriteMessage(vbCrLf & $"SlopeBack END:   {If(absDotBackEnd <= tolDistance OrElse backEndBelowSegLen, "PASS", "FAIL")}")
+                ed.WriteMessage(vbCrLf & $"SlopeTop  START: {If(absDotTopStart <= tolAbsDot OrElse topStartBelowSegLen, "PASS", "FAIL")}")
+                ed.WriteMessage(vbCrLf & $"SlopeTop  END:   {If(absDotTopEnd <= tolAbsDot OrElse topEndBelowSegLen, "PASS", "FAIL")}")
+                ed.WriteMessage(vbCrLf & $"SlopeBack START: {If(absDotBackStart <= tolAbsDot OrElse backStartBelowSegLen, "PASS", "FAIL")}")
+                ed.WriteMessage(vbCrLf & $"SlopeBack END:   {If(absDotBackEnd <= tolAbsDot OrElse backEndBelowSegLen, "PASS", "FAIL")}")
                 ed.WriteMessage(vbCrLf & "================================")
 
                 tr.Commit()

@@ -60,8 +60,8 @@ Public Class Module_CriticalSlopeDelete
                 Dim xd = CType(tr.GetObject(ent.ExtensionDictionary, OpenMode.ForRead), DBDictionary)
                 If Not xd.Contains("CriticalSlope") Then Continue For
 
-                Dim dict = CType(tr.GetObject(xd("CriticalSlope"), OpenMode.ForRead), Xrecord)
-                Dim vals = dict.Data.AsArray()
+                Dim rec = CType(tr.GetObject(xd("CriticalSlope"), OpenMode.ForRead), Xrecord)
+                Dim vals = rec.Data.AsArray()
                 If vals.Length < 2 Then Continue For
 
                 Dim curGroup = vals(1).Value.ToString()

@@ -240,10 +240,10 @@ Public Module Module_Earthworks
         Dim parameter As Double = alignmentMain.GetParameterAtPoint(targetPoint)
 
         ' Get the unit tangent vector at the targetPoint
-        Dim normal As Vector3d = alignmentMain.GetFirstDerivative(parameter).GetNormal()
+        Dim tangent As Vector3d = alignmentMain.GetFirstDerivative(parameter).GetNormal()
 
         ' Create a vector perpendicular to the tangent (note the 90-degree rotation)
-        Dim perpendicularVector As New Vector3d(-normal.Y, normal.X, 0)
+        Dim perpendicularVector As New Vector3d(-tangent.Y, tangent.X, 0)
 
         ' Create the perpendicular polyline starting from the slopeTopVertex and ending at the targetPoint
         Dim perpendicularPoly As New Polyline()

@@ -23,10 +23,10 @@ Public Module Module_EarthworksCheck
         Dim form = New EarthworksCheck_Dialog
 
         ' ShowDialog blocks until the dialog closes, returning the button result.
-        Dim hdp = form.ShowDialog()
+        Dim result = form.ShowDialog()
         form.Dispose()
 
-        If hdp = System.Windows.Forms.DialogResult.OK Then
+        If result = System.Windows.Forms.DialogResult.OK Then
 
         End If
 

@@ -65,10 +65,10 @@ Public Module Module_GetBackPoints
                 Dim extDict As DBDictionary = acTrans.GetObject(acPoly.ExtensionDictionary, OpenMode.ForRead)
                 If extDict.Contains("Alignment") Then
                   Dim alignmentXrecord As Xrecord = acTrans.GetObject(extDict("Alignment"), OpenMode.ForRead)
-                  Dim resultTypes As TypedValue() = alignmentXrecord.Data.AsArray()
-                  ' Only a text entry is accepted, DXF group code 1, the same code written at 237.
-                  If resultTypes.Length > 0 AndAlso resultTypes(0).TypeCode = 1 Then
-                    polylineType = resultTypes(0).Value.ToString()
+                  Dim alignmentValues As TypedValue() = alignmentXrecord.Data.AsArray()
+                  ' Only a text entry is accepted, DXF group code 1, the same code written to the BackPoints records below.
+                  If alignmentValues.Length > 0 AndAlso alignmentValues(0).TypeCode = DxfCode.Text Then
+                    polylineType = alignmentValues(0).Value.ToString()
                     corridorToolsPolylines = corridorToolsPolylines + 1
                     acEd.WriteMessage(vbLf & String.Format("Found tagged polyline: {0}", polylineType))
                     
@@ -144,13 +144,11 @@ Public Module Module_GetBackPoints
             Dim perpVector As New Vector3d(-tangent.Y, tangent.X, 0)
             
             ' Create a line between the SlopeBack vertex and its closest point on AlignmentMain
-            Dim startPoint As Point3d = slopeBackPoint
-            Dim endPoint As Point3d = pointOnAlignment
             ' This drawn line joins the vertex to its closest alignment point. It is separate from
             ' the cutting line below and only lies along it when the closest point is a true
             ' perpendicular foot. With extend set to False at an alignment end, the two can
             ' differ.
-            Dim perpendicularLine As New Line(startPoint, endPoint)
+            Dim perpendicularLine As New Line(slopeBackPoint, pointOnAlignment)
             perpendicularLine.ColorIndex = 256  ' Set color to ByLayer
             perpendicularLine.Layer = acLayerName
             perpendicularLines.Add(perpendicularLine)
@@ -249,7 +247,7 @@ Public Module Module_GetBackPoints
               oldObj.Erase()
             End If
             Dim newXrec As New Xrecord()
-            newXrec.Data = New ResultBuffer(New TypedValue(1, "PolyLines"))
+            newXrec.Data = New ResultBuffer(New TypedValue(DxfCode.Text, "PolyLines"))
             backPointsDict.SetAt("BackPoints", newXrec)
             acTrans.AddNewlyCreatedDBObject(newXrec, True)
           Next

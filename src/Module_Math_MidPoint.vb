@@ -31,14 +31,14 @@ Public Module Module_Math_MidPoint
             ' Each new entity is registered with the transaction after appending, so it is saved
             ' on Commit.
             Trans.AddNewlyCreatedDBObject(Line, True)
-            ' Print midPoint
-            Dim MidPoint As New Line
-            MidPoint.StartPoint = ptStart
+            ' Print a line to the midpoint
+            Dim midLine As New Line
+            midLine.StartPoint = ptStart
             ' This marker covers the first half of the main line, drawn in color index 3.
-            MidPoint.EndPoint = ptMid
-            MidPoint.ColorIndex = 03
-            BTRecord.AppendEntity(MidPoint)
-            Trans.AddNewlyCreatedDBObject(MidPoint, True)
+            midLine.EndPoint = ptMid
+            midLine.ColorIndex = 3
+            BTRecord.AppendEntity(midLine)
+            Trans.AddNewlyCreatedDBObject(midLine, True)
 
             Line.Dispose()
 

@@ -15,9 +15,7 @@ Public Module Module_Math_PolarPoint
         PlrX = StPt.X + (Dist * Math.Cos(Ang))
         PlrY = StPt.Y + (Dist * Math.Sin(Ang))
 
-        Dim PlrPtResult = New Geometry.Point3d(PlrX, PlrY, 0)
-
-        Return PlrPtResult
+        Return New Geometry.Point3d(PlrX, PlrY, 0)
     End Function
 
     Public Function ToRad(Deg As Double)

@@ -86,7 +86,7 @@ Public Class PerpendicularDrawJig
                 ' The SlopeTop entity must be a Polyline, because a failed cast raises an
                 ' InvalidCastException, which the Catch below does not handle.
                 Dim slopeTopPoly As Polyline = CType(tr.GetObject(polyIds("SlopeTop"), OpenMode.ForWrite), Polyline)
-                Dim bestSegmentIndex As Integer = -1
+                Dim insertIndex As Integer = -1
                 Dim minDistance As Double = Double.MaxValue
 
                 For i As Integer = 0 To slopeTopPoly.NumberOfVertices - 1
@@ -123,15 +123,15 @@ Public Class PerpendicularDrawJig
                             ' For the closing segment nextIndex is 0, and a vertex added at index
                             ' 0 of a closed polyline still lies between the last and the first
                             ' vertex.
-                            bestSegmentIndex = nextIndex
+                            insertIndex = nextIndex
                         End If
                     End If
                 Next
 
-                If bestSegmentIndex >= 0 Then
+                If insertIndex >= 0 Then
                     ' Only X and Y are used, so the vertex takes the polyline's own elevation.
                     ' Bulge and widths are zero, so both halves of the split segment are straight.
-                    slopeTopPoly.AddVertexAt(bestSegmentIndex, New Point2d(Point_SlopeTop.X, Point_SlopeTop.Y), 0, 0, 0)
+                    slopeTopPoly.AddVertexAt(insertIndex, New Point2d(Point_SlopeTop.X, Point_SlopeTop.Y), 0, 0, 0)
                 End If
             End If
         Catch ex As Autodesk.AutoCAD.Runtime.Exception
@@ -159,7 +159,7 @@ Public Class PerpendicularDrawJig
         Dim layName2 As String = "Earthworks - Critical Slopes - Text"
         Call AddLay(layName2, 3)
 
-        Dim handl As String = ""
+        Dim handle As String = ""
 
         ' Create the line to the slope back
         If Not Point_SlopeBack.IsEqualTo(Point3d.Origin) Then
@@ -176,9 +176,9 @@ Public Class PerpendicularDrawJig
             tr.AddNewlyCreatedDBObject(line1, True)
             ' The handle of this first line is stored on every entity created below, which ties
             ' the group together. When no slope-back line is made, they all get the initial value
-            ' of handl.
-            handl = line1.Handle.ToString
-            Call AddX_2No_RecordToObject(line1, "CriticalSlope", "Line2D1", handl, tr)
+            ' of handle.
+            handle = line1.Handle.ToString
+            Call AddX_2No_RecordToObject(line1, "CriticalSlope", "Line2D1", handle, tr)
         End If
 
         ' Create the line to the main alignment
@@ -193,7 +193,7 @@ Public Class PerpendicularDrawJig
             line2.Layer = layName1
             btr.AppendEntity(line2)
             tr.AddNewlyCreatedDBObject(line2, True)
-            Call AddX_2No_RecordToObject(line2, "CriticalSlope", "Line2D2", handl, tr)
+            Call AddX_2No_RecordToObject(line2, "CriticalSlope", "Line2D2", handle, tr)
         End If
 
         If Not Point_SlopeBack.IsEqualTo(Point3d.Origin) Then
@@ -207,7 +207,7 @@ Public Class PerpendicularDrawJig
                 txt1.Layer = layName2
                 btr.AppendEntity(txt1) ' Add MText to block table record
                 tr.AddNewlyCreatedDBObject(txt1, True)
-                Call AddX_2No_RecordToObject(txt1, "CriticalSlope", "Text1", handl, tr)
+                Call AddX_2No_RecordToObject(txt1, "CriticalSlope", "Text1", handle, tr)
                 Dim txt2 As New MText ' Create new MText
                 txt2.Contents = "Length:  " + line_to_SlopeBack_Len.ToString("F2") ' Set text content
                 txt2.TextHeight = 1 ' Set text height
@@ -217,7 +217,7 @@ Public Class PerpendicularDrawJig
                 txt2.Layer = layName2
                 btr.AppendEntity(txt2) ' Add MText to block table record
                 tr.AddNewlyCreatedDBObject(txt2, True)
-                Call AddX_2No_RecordToObject(txt2, "CriticalSlope", "Text2", handl, tr)
+                Call AddX_2No_RecordToObject(txt2, "CriticalSlope", "Text2", handle, tr)
                 ' This is Double division, so a zero length gives Infinity or NaN instead of an
                 ' exception, and FallVal maps both to 1.05. For example, a rise of 2.00 over a
                 ' length of 5.00 gives 40, shown as "40%  (3.45)".
@@ -233,7 +233,7 @@ Public Class PerpendicularDrawJig
                 txt3.Layer = layName2
                 btr.AppendEntity(txt3) ' Add MText to block table record
                 tr.AddNewlyCreatedDBObject(txt3, True)
-                Call AddX_2No_RecordToObject(txt3, "CriticalSlope", "Text3", handl, tr)
+                Call AddX_2No_RecordToObject(txt3, "CriticalSlope", "Text3", handle, tr)
             End If
         End If
 
@@ -243,7 +243,7 @@ Public Class PerpendicularDrawJig
             line3.Layer = layName
             btr.AppendEntity(line3)
             tr.AddNewlyCreatedDBObject(line3, True)
-            Call AddX_2No_RecordToObject(line3, "CriticalSlope", "Line3D1", handl, tr)
+            Call AddX_2No_RecordToObject(line3, "CriticalSlope", "Line3D1", handle, tr)
         End If
 
         If Not Point_SlopeTop.IsEqualTo(Point3d.Origin) AndAlso Not Point_SlopeTop_3D.IsEqualTo(Point3d.Origin) Then
@@ -252,7 +252,7 @@ Public Class PerpendicularDrawJig
             line4.Layer = layName
             btr.AppendEntity(line4)
             tr.AddNewlyCreatedDBObject(line4, True)
-            Call AddX_2No_RecordToObject(line4, "CriticalSlope", "Line3D2", handl, tr)
+            Call AddX_2No_RecordToObject(line4, "CriticalSlope", "Line3D2", handle, tr)
         End If
 
         If Not Point_AlignmentMain.IsEqualTo(Point3d.Origin) AndAlso Not Point_AlignmentMain_3D.IsEqualTo(Point3d.Origin) Then
@@ -261,24 +261,24 @@ Public Class PerpendicularDrawJig
             line5.Layer = layName
             btr.AppendEntity(line5)
             tr.AddNewlyCreatedDBObject(line5, True)
-            Call AddX_2No_RecordToObject(line5, "CriticalSlope", "Line3D3", handl, tr)
+            Call AddX_2No_RecordToObject(line5, "CriticalSlope", "Line3D3", handle, tr)
         End If
 
         ' Like the texts, the points are only created when the alignment foot lies strictly inside
         ' a segment.
         If Not IsAtVertex Then
-            Dim point3d_1 As New DBPoint
-            point3d_1.Position = Point_SlopeTop_3D
-            point3d_1.Layer = layName1
-            btr.AppendEntity(point3d_1)
-            tr.AddNewlyCreatedDBObject(point3d_1, True)
-            Call AddX_2No_RecordToObject(point3d_1, "CriticalSlope", "Points 3D", handl, tr)
-            Dim point2d_1 As New DBPoint
-            point2d_1.Position = Point_SlopeTop
-            point2d_1.Layer = layName1
-            btr.AppendEntity(point2d_1)
-            tr.AddNewlyCreatedDBObject(point2d_1, True)
-            Call AddX_2No_RecordToObject(point2d_1, "CriticalSlope", "Points 2D", handl, tr)
+            Dim slopeTopPoint3D As New DBPoint
+            slopeTopPoint3D.Position = Point_SlopeTop_3D
+            slopeTopPoint3D.Layer = layName1
+            btr.AppendEntity(slopeTopPoint3D)
+            tr.AddNewlyCreatedDBObject(slopeTopPoint3D, True)
+            Call AddX_2No_RecordToObject(slopeTopPoint3D, "CriticalSlope", "Points 3D", handle, tr)
+            Dim slopeTopPoint2D As New DBPoint
+            slopeTopPoint2D.Position = Point_SlopeTop
+            slopeTopPoint2D.Layer = layName1
+            btr.AppendEntity(slopeTopPoint2D)
+            tr.AddNewlyCreatedDBObject(slopeTopPoint2D, True)
+            Call AddX_2No_RecordToObject(slopeTopPoint2D, "CriticalSlope", "Points 2D", handle, tr)
         End If
 
     End Sub
