@@ -3,10 +3,10 @@ Imports System.Windows.Forms
 Public Module Module_Allow_Characters
     Public Sub Allow_Characters(tb As TextBox, e As EventArgs)
         If TypeOf e Is KeyPressEventArgs Then
-            Dim e2 As KeyPressEventArgs = e
+            Dim kpe As KeyPressEventArgs = e
             ' Control characters pass so Backspace still works; any other key must be a letter,
             ' digit or listed symbol.
-            e2.Handled = Not Char.IsControl(e2.KeyChar) AndAlso Not Char.IsLetterOrDigit(e2.KeyChar) AndAlso "_-{}[]+!£$%^&().@'#~ ".IndexOf(e2.KeyChar) < 0
+            kpe.Handled = Not Char.IsControl(kpe.KeyChar) AndAlso Not Char.IsLetterOrDigit(kpe.KeyChar) AndAlso "_-{}[]+!£$%^&().@'#~ ".IndexOf(kpe.KeyChar) < 0
         Else
             ' must be called from Validating or Leave
             ' The point of this approach is that the code remains

@@ -11,13 +11,13 @@ Public Module Module_Allow_Numbers
             Char.IsDigit(kpe.KeyChar) OrElse
             kpe.KeyChar = "."c)
         Else
-            Dim i As Integer = tb.SelectionStart
+            Dim curPos As Integer = tb.SelectionStart
             tb.Text = New String(tb.Text.
                 Where(Function(c) Char.IsDigit(c) OrElse
                 c = "."c).ToArray)
             ' Clamp the caret: stripping "12a" with the caret at 3 leaves "12" with the caret at
             ' 2.
-            tb.SelectionStart = Math.Min(i, tb.Text.Length)
+            tb.SelectionStart = Math.Min(curPos, tb.Text.Length)
         End If
     End Sub
 

@@ -19,7 +19,7 @@ Public Module Module_ArrowHead
     <CommandMethod(NameOf(ArrowHead))>
     Public Sub ArrowHead()
         'Get the current document and database
-        Dim acDoc As Editor = Application.DocumentManager.MdiActiveDocument.Editor
+        Dim acEditor As Editor = Application.DocumentManager.MdiActiveDocument.Editor
         Dim acCurDb As Database
         Dim acDocument As Autodesk.AutoCAD.ApplicationServices.Document = Application.DocumentManager.MdiActiveDocument
         acCurDb = acDocument.Database
@@ -32,7 +32,7 @@ Public Module Module_ArrowHead
 
             layerName = "DIM Arrow"
             BlockName_ArrowHead = "ArrowHead"
-            Dim acUCS = acDoc.CurrentUserCoordinateSystem
+            Dim acUCS = acEditor.CurrentUserCoordinateSystem
             Using acTrans As Transaction = acCurDb.TransactionManager.StartTransaction
 
 
@@ -48,22 +48,22 @@ Public Module Module_ArrowHead
                 ' Open the Block table record of the current space for write
                 Dim acBlkTblRec As BlockTableRecord
                 acBlkTblRec = acTrans.GetObject(acCurDb.CurrentSpaceId, OpenMode.ForWrite)
-                Dim JigParentClass As Jig_ArrowHead
-                JigParentClass = New Jig_ArrowHead()
+                Dim ArrowJig As Jig_ArrowHead
+                ArrowJig = New Jig_ArrowHead()
                 Dim PromptPointRes As PromptPointResult
-                PromptPointRes = JigParentClass.StartJig()
+                PromptPointRes = ArrowJig.StartJig()
                 ' On cancel the transaction ends uncommitted, so no reference is added.
                 If PromptPointRes.Status <> PromptStatus.OK Then
-                    acDoc.WriteMessage(vbCrLf & "Jig canceled or failed.")
+                    acEditor.WriteMessage(vbCrLf & "Jig canceled or failed.")
                     Exit Sub
                 End If
                 'define the insert point
-                Dim INSPt As Point3d = JigParentClass.InsPt
+                Dim INSPt As Point3d = ArrowJig.InsPt
                 ' Create a block reference. The jig's point is in world coordinates, so it is taken
                 ' into the UCS first and basing the reference to the UCS puts it back on the pick.
                 Dim acBlkRef As New BlockReference(INSPt.TransformBy(acUCS.Inverse()), acBlkTbl(BlockName_ArrowHead))
                 'Base the block reference to UCS
-                acBlkRef.TransformBy(acDoc.CurrentUserCoordinateSystem)
+                acBlkRef.TransformBy(acEditor.CurrentUserCoordinateSystem)
                 ' Add the block reference to the current space
                 acBlkTblRec.AppendEntity(acBlkRef)
                 acTrans.AddNewlyCreatedDBObject(acBlkRef, True)
@@ -71,7 +71,7 @@ Public Module Module_ArrowHead
                 acTrans.Commit()
             End Using
         Catch ex As InvalidCastException
-            acDoc.WriteMessage(vbCrLf & "There was an error in input!!!")
+            acEditor.WriteMessage(vbCrLf & "There was an error in input!!!")
         End Try
     End Sub
 
@@ -102,16 +102,15 @@ Public Module Module_ArrowHead
             AddLay(layerName, 4)
             ' Set the insertion point for the block
             Dim acPt3d As New Point3d(0, 0, 0)
-            Dim ptgia1 As New Point3d(0, 0, 0)
-            Dim ptgia2 As New Point3d(0, -1, 0)
+            Dim baseCentre As New Point3d(0, -1, 0)
             ' arR is the distance of each base corner from (0, -1), so the arrow is 1 unit long
             ' from tip to base.
             Dim arR = 1.0 / 6.0
-            Dim p2 As Point3d = PlrPt(ptgia2, 0, arR)
-            Dim p1 As Point3d = PlrPt(ptgia2, 180, arR)
-            Dim vertices1 As Point3dCollection = New Point3dCollection From {p2, acPt3d, p1}
+            Dim p2 As Point3d = PlrPt(baseCentre, 0, arR)
+            Dim p1 As Point3d = PlrPt(baseCentre, 180, arR)
+            Dim vertices As Point3dCollection = New Point3dCollection From {p2, acPt3d, p1}
             ' The polyline is closed, has zero width, and has vertices p2, tip, p1.
-            Dim accPline As New Polyline2d(Poly2dType.SimplePoly, vertices1, 0, True, 0.0, 0.0, Nothing)
+            Dim accPline As New Polyline2d(Poly2dType.SimplePoly, vertices, 0, True, 0.0, 0.0, Nothing)
             ' Colour index 0 is ByBlock, so the inserted arrow takes the colour of its reference.
             accPline.ColorIndex = 0
             accPline.Layer = layerName
@@ -126,8 +125,7 @@ Public Module Module_ArrowHead
                 acBlkTbl.UpgradeOpen()
 
                 ' Add the new block to the block table
-                Dim acObjId As ObjectId
-                acObjId = acBlkTbl.Add(acBlk)
+                acBlkTbl.Add(acBlk)
                 acTrans.AddNewlyCreatedDBObject(acBlk, True)
 
                 ' Add the arrow outline and its solid fill to the block

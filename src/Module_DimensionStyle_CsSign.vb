@@ -26,7 +26,7 @@ Public Module Module_DimensionStyle_CsSign
 
             acDimStyleTbl = acTrans.GetObject(acCurDb.DimStyleTableId, OpenMode.ForRead)
 
-            Dim objectId__1 As ObjectId = ObjectId.Null
+            Dim acDimStyleId As ObjectId = ObjectId.Null
             If Not acDimStyleTbl.Has(StyleName_CsSign) Then
                 ' The table is opened for write only on this branch, when a record is actually
                 ' added.
@@ -51,13 +51,13 @@ Public Module Module_DimensionStyle_CsSign
                 acDimStyleTblRec.Dimpost = "m"
                 acDimStyleTblRec.Dimtxsty = GetTextStyleId(acCurDb, StyleName_Simplex)
 
-                objectId__1 = acDimStyleTbl.Add(acDimStyleTblRec)
+                acDimStyleId = acDimStyleTbl.Add(acDimStyleTblRec)
                 acTrans.AddNewlyCreatedDBObject(acDimStyleTblRec, True)
             Else
-                objectId__1 = acDimStyleTbl(StyleName_CsSign)
+                acDimStyleId = acDimStyleTbl(StyleName_CsSign)
             End If
 
-            Dim acDimStyleTblRec1 As DimStyleTableRecord = CType(acTrans.GetObject(objectId__1, OpenMode.ForRead), DimStyleTableRecord)
+            Dim acDimStyleTblRec1 As DimStyleTableRecord = CType(acTrans.GetObject(acDimStyleId, OpenMode.ForRead), DimStyleTableRecord)
 
             If acDimStyleTblRec1.ObjectId <> acCurDb.Dimstyle Then
                 acCurDb.Dimstyle = acDimStyleTblRec1.ObjectId

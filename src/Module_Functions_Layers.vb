@@ -22,11 +22,11 @@ Public Module Module_Functions_Layers
         LayName = LayName.Trim()
 
         ' Characters outside this set become underscores, so "Road/Edge*1" becomes "Road_Edge_1".
-        Dim sigmaString As String = "abcdefghijklmnopqrstuvwxyzABCDEFGHIJKLMNOPQRSTUVWXYZ0123456789_-{}[]+!£$%^&().@'#~ "
+        Dim allowedChars As String = "abcdefghijklmnopqrstuvwxyzABCDEFGHIJKLMNOPQRSTUVWXYZ0123456789_-{}[]+!£$%^&().@'#~ "
         Dim sb As New StringBuilder()
 
         For Each c As Char In LayName
-            If sigmaString.Contains(c) Then
+            If allowedChars.Contains(c) Then
                 sb.Append(c)
             Else
                 sb.Append("_"c)

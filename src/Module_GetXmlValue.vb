@@ -12,19 +12,19 @@ Public Module Module_GetXmlValue
         Dim ed As Editor = doc.Editor
 
         Dim xmlFilePath As String = Fold_Main_Loc & "\DialogSaves\OS_Path.xml"
-        Dim xmlVal As String = "TextBoxValue1"
+        Dim elementName As String = "TextBoxValue1"
 
-        Dim myReturnVal As String = Module_GetXmlValue.GetXmlValue(xmlFilePath, xmlVal)
+        Dim myReturnVal As String = Module_GetXmlValue.GetXmlValue(xmlFilePath, elementName)
 
         MsgBox(myReturnVal)
 
     End Sub
 
     ''' <summary>
-    ''' Returns the inner text of the first element named xmlVal anywhere in the file, or an empty
+    ''' Returns the inner text of the first element named elementName anywhere in the file, or an empty
     ''' string when the file or element is missing.
     ''' </summary>
-    Function GetXmlValue(ByVal xmlFilePath As String, ByVal xmlVal As String) As String
+    Function GetXmlValue(ByVal xmlFilePath As String, ByVal elementName As String) As String
         Dim returnedVal As String = ""
 
         ' Load the XML file
@@ -33,7 +33,7 @@ Public Module Module_GetXmlValue
             xmlDoc.Load(xmlFilePath)
 
             ' Retrieve the value of the XML node
-            Dim xmlNode As System.Xml.XmlNode = xmlDoc.SelectSingleNode("//" & xmlVal)
+            Dim xmlNode As System.Xml.XmlNode = xmlDoc.SelectSingleNode("//" & elementName)
             If xmlNode IsNot Nothing Then
                 returnedVal = xmlNode.InnerText
             End If

@@ -25,7 +25,7 @@ Public Module Module_PolyDimDelete
         ' Only plain text entries (DxfCode.Text) count. If there are several, the last one wins,
         ' so Text entries "A" then "B" return "B".
         For Each tv As TypedValue In values
-            If tv.TypeCode = CInt(DxfCode.Text) Then
+            If tv.TypeCode = DxfCode.Text Then
                 uniqueIDs.Add(tv.Value.ToString())
             End If
         Next

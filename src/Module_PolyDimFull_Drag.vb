@@ -163,9 +163,9 @@ Public Module Module_PolyDimFull_Drag
                 If PolyMid IsNot Nothing Then
                     ' Half the offset line's length gives the midpoint, so a 20 unit line puts the
                     ' text anchor 10 units along it.
-                    Dim LineLength As Double = PolyMid.Length / 2
-                    Dim midPoint As Point3d = PolyMid.GetPointAtDist(LineLength)
-                    Dim param As Double = PolyMid.GetParameterAtDistance(LineLength)
+                    Dim halfLength As Double = PolyMid.Length / 2
+                    Dim midPoint As Point3d = PolyMid.GetPointAtDist(halfLength)
+                    Dim param As Double = PolyMid.GetParameterAtDistance(halfLength)
                     Dim dir As Vector3d = PolyMid.GetFirstDerivative(param).GetNormal()
                     ' The rotation is in radians, as DBText expects. It comes from the tangent at the
                     ' midpoint, so the text follows the line there.
@@ -436,14 +436,14 @@ Public Module Module_PolyDimFull_Drag
                         draw.Geometry.Draw(Arr_End)
                         Arr_End.Dispose()
                     End If
-                    ' Calculate the length of the line for the text
-                    Dim LineLength As Double = PolyIN.Length / 2
+                    ' Calculate half the length of the line for the text
+                    Dim halfLength As Double = PolyIN.Length / 2
 
                     ' Get the point at the midpoint of the line
-                    Dim midPoint As Point3d = PolyIN.GetPointAtDist(LineLength)
+                    Dim midPoint As Point3d = PolyIN.GetPointAtDist(halfLength)
 
                     ' Get the parameter at that midpoint to find the rotation angle
-                    Dim param As Double = PolyIN.GetParameterAtDistance(LineLength)
+                    Dim param As Double = PolyIN.GetParameterAtDistance(halfLength)
 
                     ' Calculate the line's rotation angle
                     Dim dir As Vector3d = PolyIN.GetFirstDerivative(param).GetNormal()

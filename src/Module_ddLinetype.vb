@@ -23,16 +23,16 @@ Module Module_ddLinetype
         Dim doc As adWin.Document = adWin.Core.Application.DocumentManager.MdiActiveDocument
         Dim db As acDb.Database = doc.Database
 
-        Dim Stylename As String = "DASHED"
+        Dim LinetypeName As String = "DASHED"
 
         Using tr As acDb.Transaction = db.TransactionManager.StartTransaction()
             Dim lt As acDb.LinetypeTable
             lt = tr.GetObject(db.LinetypeTableId, acDb.OpenMode.ForRead)
 
-            If Not lt.Has(Stylename) Then
+            If Not lt.Has(LinetypeName) Then
                 ' The database loads the definition from acad.lin itself; the transaction only
                 ' covers reading the table.
-                db.LoadLineTypeFile(Stylename, "acad.lin")
+                db.LoadLineTypeFile(LinetypeName, "acad.lin")
             Else
 
             End If
@@ -48,14 +48,12 @@ Module Module_ddLinetype
         Dim doc As adWin.Document = adWin.Core.Application.DocumentManager.MdiActiveDocument
         Dim db As acDb.Database = doc.Database
 
-        Dim Stylename As String = LineName
-
         Using tr As acDb.Transaction = db.TransactionManager.StartTransaction()
             Dim lt As acDb.LinetypeTable
             lt = tr.GetObject(db.LinetypeTableId, acDb.OpenMode.ForRead)
 
-            If Not lt.Has(Stylename) Then
-                db.LoadLineTypeFile(Stylename, "acad.lin")
+            If Not lt.Has(LineName) Then
+                db.LoadLineTypeFile(LineName, "acad.lin")
             Else
 
             End If

@@ -21,8 +21,8 @@ Partial Public Class OS_Path
     Private Function GetSaveFilePath() As String
         ' The file is named after the form's Name, giving "OS_Path.xml"; renaming the form starts
         ' a new settings file.
-        Dim handleFileName As String = Me.Name.ToString() & ".xml"
-        Return System.IO.Path.Combine(Module_Locations.Fold_DialogSaves_Loc, handleFileName)
+        Dim fileName As String = Me.Name & ".xml"
+        Return System.IO.Path.Combine(Module_Locations.Fold_DialogSaves_Loc, fileName)
     End Function
 
     Private Sub EnsureFileExists()

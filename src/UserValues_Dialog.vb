@@ -33,7 +33,7 @@ Public Class UserValues_Dialog
 
     End Sub
     Private Function GetSaveFilePath() As String
-        Dim fileName As String = Me.Name.ToString + ".xml"
+        Dim fileName As String = Me.Name + ".xml"
         Return Path.Combine(Fold_DialogSaves_Loc, fileName)
     End Function
     Private Sub EnsureFileExists()
