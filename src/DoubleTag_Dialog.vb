@@ -1,7 +1,7 @@
 Public Class DoubleTag_Dialog
 
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub DoubleTag_Dialog_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
     End Sub
 

@@ -8,7 +8,7 @@ Public Class KerbsCheck_Dialog
     ''' Each tag gets its own full pass over model space, so the drawing is scanned three times
     ''' while the dialog opens.
     ''' </summary>
-    Private Sub KerbsCheck__Dialog_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub KerbsCheck_Dialog_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim count_AlgnChain As Double = CountTaggedPoly_Count("AlignmentMain")
         Dim count_AlgnTop As Double = CountTaggedPoly_Count("SlopeTop")
         Dim count_AlgnBack As Double = CountTaggedPoly_Count("SlopeBack")

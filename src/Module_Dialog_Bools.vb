@@ -205,7 +205,7 @@ Public Module Module_Dialog_Bools
 
 
     ''' <summary>
-    ''' Uses the same filter as CountTaggedPolylineCount but stops at the first match. It returns
+    ''' Uses the same filter as CountTaggedPoly_Count but stops at the first match. It returns
     ''' True exactly when that count would be at least 1.
     ''' </summary>
     Public Function FindTaggedPolylineByName(TagName As String, ValueName As String) As Boolean

@@ -11,7 +11,7 @@ Public Module Module_OpenCurrentFolder
     ''' as a separate process.
     ''' </summary>
     <CommandMethod("OpenCurrentFolder")>
-    Sub QuigTest()
+    Sub OpenCurrentFolder()
 
         Dim doc = Application.DocumentManager.MdiActiveDocument()
         Dim db As Database = doc.Database

@@ -10,7 +10,7 @@ Imports System.Runtime.InteropServices
 
 Public Module Module_OpenCurrentFolderLocation
     <CommandMethod("OpenCurrentFolderLocation")>
-    Sub QuigTest()
+    Sub OpenCurrentFolderLocation()
 
         Dim doc = Application.DocumentManager.MdiActiveDocument()
         Dim db As Database = doc.Database

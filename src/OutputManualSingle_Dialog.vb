@@ -4,7 +4,7 @@ Public Class OutputManualSingle_Dialog
 
     Private _colorDialogOpen As Boolean = False
 
-    Private Sub PointToLength_Dialog_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub OutputManualSingle_Dialog_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' The file must exist before LoadDialogData runs. On first use, the defaults written here
         ' replace the designer's initial texts.
         EnsureFileExists()

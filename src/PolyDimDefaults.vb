@@ -17,7 +17,7 @@ Public Class PolyDimDefaults
 
     Private saveManager As New SaveLoadManager(Of Dialog4ItemsData)
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub PolyDimDefaults_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         EnsureFileExists()
         LoadDialogData()
     End Sub
@@ -85,28 +85,28 @@ Public Class PolyDimDefaults
 
     End Sub
 
-    Private Sub Tb_TextHeight_TextChanged(sender As Object, e As KeyPressEventArgs) Handles Tb_TextHeight.KeyPress
+    Private Sub Tb_TextHeight_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Tb_TextHeight.KeyPress
         If Char.IsControl(e.KeyChar) Then Return
         If Char.IsDigit(e.KeyChar) Then Return
         If e.KeyChar = "."c AndAlso Not Tb_TextHeight.Text.Contains(".") Then Return
         e.Handled = True
     End Sub
 
-    Private Sub Tb_TextOffset_TextChanged(sender As Object, e As KeyPressEventArgs) Handles Tb_TextOffset.KeyPress
+    Private Sub Tb_TextOffset_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Tb_TextOffset.KeyPress
         If Char.IsControl(e.KeyChar) Then Return
         If Char.IsDigit(e.KeyChar) Then Return
         If e.KeyChar = "."c AndAlso Not Tb_TextOffset.Text.Contains(".") Then Return
         e.Handled = True
     End Sub
 
-    Private Sub Tb_BlockScale_TextChanged(sender As Object, e As KeyPressEventArgs) Handles Tb_BlockScale.KeyPress
+    Private Sub Tb_BlockScale_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Tb_BlockScale.KeyPress
         If Char.IsControl(e.KeyChar) Then Return
         If Char.IsDigit(e.KeyChar) Then Return
         If e.KeyChar = "."c AndAlso Not Tb_BlockScale.Text.Contains(".") Then Return
         e.Handled = True
     End Sub
 
-    Private Sub Tb_SidesOffset_TextChanged(sender As Object, e As KeyPressEventArgs) Handles Tb_SidesOffset.KeyPress
+    Private Sub Tb_SidesOffset_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Tb_SidesOffset.KeyPress
         If Char.IsControl(e.KeyChar) Then Return
         If Char.IsDigit(e.KeyChar) Then Return
         If e.KeyChar = "."c AndAlso Not Tb_SidesOffset.Text.Contains(".") Then Return

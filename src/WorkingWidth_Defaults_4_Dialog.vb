@@ -5,7 +5,7 @@ Public Class WorkingWidth_Defaults_4_Dialog
     ''' The file must exist before LoadDialogData runs, so on first opening the defaults are written
     ''' and then read back like any saved file.
     ''' </summary>
-    Private Sub WorkingWidth_Defaults_3_Dialog_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub WorkingWidth_Defaults_4_Dialog_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Ensure the file exists at startup
         EnsureFileExists()
 
@@ -180,15 +180,15 @@ Public Class WorkingWidth_Defaults_4_Dialog
     ''' This runs on mouse down over the swatch, not on paint. The chosen colour is passed back
     ''' through the text box.
     ''' </summary>
-    Private Sub Pnl_Col_Output_Paint(sender As Object, e As EventArgs) Handles Pnl_Col_Output.MouseDown
+    Private Sub Pnl_Col_Output_MouseDown(sender As Object, e As EventArgs) Handles Pnl_Col_Output.MouseDown
         PickAutoCADColor(Pnl_Col_Output, Tb_Col_Output)
     End Sub
 
-    Private Sub Pnl_Col_WrkWid_Paint(sender As Object, e As EventArgs) Handles Pnl_Col_WrkWid.MouseDown
+    Private Sub Pnl_Col_WrkWid_MouseDown(sender As Object, e As EventArgs) Handles Pnl_Col_WrkWid.MouseDown
         PickAutoCADColor(Pnl_Col_WrkWid, Tb_Col_WrkWid)
     End Sub
 
-    Private Sub Pnl_Col_VhicInt_Paint(sender As Object, e As EventArgs) Handles Pnl_Col_VhicInt.MouseDown
+    Private Sub Pnl_Col_VhicInt_MouseDown(sender As Object, e As EventArgs) Handles Pnl_Col_VhicInt.MouseDown
         PickAutoCADColor(Pnl_Col_VhicInt, Tb_Col_VhicInt)
     End Sub
 
