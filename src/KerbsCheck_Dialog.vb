@@ -36,8 +36,8 @@ Public Class KerbsCheck_Dialog
     ''' <summary>
     ''' True shows green "True", and False shows red "False".
     ''' </summary>
-    Private Sub UpdateLabel_Bool(ByRef label As Label, TruFalse As Boolean)
-        If TruFalse = True Then
+    Private Sub UpdateLabel_Bool(ByRef label As Label, value As Boolean)
+        If value = True Then
             label.Text = "True"
             label.ForeColor = Color.Green
         Else
